@@ -1,0 +1,57 @@
+Module Funciones_generales
+    ''' <summary>
+    ''' Left-pads NUMERO with zeros up to digitos characters, so ("7", 3) gives "007". Longer input
+    ''' is returned unchanged, not truncated.
+    ''' </summary>
+    Function EncerarPuntoemision(NUMERO As String, digitos As Long) As String
+        Dim SALIDA_CON_CERO As String
+        SALIDA_CON_CERO = 1
+        Dim cadena As String
+        Dim j As Long
+        cadena = ""
+        Dim i As Object
+        j = Len(NUMERO)
+
+        For i = 1 To digitos - j
+            cadena = cadena + "0"
+        Next
+
+        cadena = cadena + NUMERO
+        SALIDA_CON_CERO = cadena
+
+        Return SALIDA_CON_CERO
+    End Function
+    ''' <summary>
+    ''' Digits are weighted 2..7 cyclically from the right, and non-digits count as 0. For example,
+    ''' "12" gives 2×2 + 1×3 = 7, then 11 − 7 = 4.
+    ''' </summary>
+    Function moduloonce(cadena As String) As String
+        Dim reverso As String
+        reverso = StrReverse(cadena)
+        Dim nuevoreverso As String
+        Dim mui As Long
+        Dim asignable As Long = 2
+        Dim producto As Long
+        Dim sumaProducto As Long
+        For mui = 1 To Len(reverso)
+            nuevoreverso = Mid(reverso, CInt(mui), 1)
+            producto = Val(nuevoreverso) * asignable
+            sumaProducto = sumaProducto + producto
+            asignable = asignable + 1
+            If asignable > 7 Then
+                asignable = 2
+            End If
+        Next
+
+        Dim mod11 As Object
+        Dim n2 As Long
+
+        mod11 = (sumaProducto) Mod 11
+
+        n2 = 11 - mod11
+
+        ' The result is in the range 1–11, with remainders 0 and 1 giving 11 and 10. Str adds a
+        ' leading space.
+        Return Str(n2)
+    End Function
+End Module

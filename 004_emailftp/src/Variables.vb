@@ -1,0 +1,3 @@
+Module Variables
+    Public Cadena_Conexion_SQL As String
+End Module
