@@ -171,7 +171,7 @@ Partial Public Class FrmGeneraPDF
                         cb.RestoreState()
                         cb.BeginText()
                         cb.SetFontAndSize(helvetica, 6) 'fuente extranjera
-                        Dim bf As BaseFont = iTextSharp.text.FontFactory.GetFont(FontFactory.HELVETICA, 12, Font.NORMAL).BaseFont
+                        Dim bf As BaseFont = iTextSharp.text.FontFactory.GetFont(FontFactory.HELVETICA, 12, iTextSharp.text.Font.NORMAL).BaseFont
                         cb.SetFontAndSize(bf, 12)
 
                         cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "RUC: " & E_ruc_empresa, 270, 730, 0)
@@ -339,7 +339,7 @@ Partial Public Class FrmGeneraPDF
                                 cb.RestoreState()
                                 cb.BeginText()
                                 cb.SetFontAndSize(helvetica, 6) 'fuente extranjera
-                                bf = iTextSharp.text.FontFactory.GetFont(FontFactory.HELVETICA, 12, Font.NORMAL).BaseFont
+                                bf = iTextSharp.text.FontFactory.GetFont(FontFactory.HELVETICA, 12, iTextSharp.text.Font.NORMAL).BaseFont
                                 cb.SetFontAndSize(bf, 12)
 
                                 cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "RUC: " & E_ruc_empresa, 270, 730, 0)
@@ -428,7 +428,7 @@ Partial Public Class FrmGeneraPDF
                                 linea = 450
                                 ' The font is reset to size 8 so detail rows on a new page match
                                 ' the first page, even when the header row is missing.
-                                bf = iTextSharp.text.FontFactory.GetFont(FontFactory.HELVETICA, 12, Font.NORMAL).BaseFont
+                                bf = iTextSharp.text.FontFactory.GetFont(FontFactory.HELVETICA, 12, iTextSharp.text.Font.NORMAL).BaseFont
                                 cb.SetFontAndSize(bf, 8)
 
                                 cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "CODIGO", 15, 460, 0)

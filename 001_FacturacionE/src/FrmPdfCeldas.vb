@@ -239,7 +239,7 @@ Public Class FrmPdfCeldas
         ' starts 4 points larger than the one above (12, 16, 20).
         Dim tamanoFuentes() As Integer = {12, 16, 20, 16, 20, 24, 20, 24, 28}
         For i As Integer = 1 To 9
-            Dim celda As New PdfPCell(New Phrase("Celda " & i.ToString, New Font(Font.FontFamily.HELVETICA, tamanoFuentes(i - 1))))
+            Dim celda As New PdfPCell(New Phrase("Celda " & i.ToString, New Font(iTextSharp.text.Font.HELVETICA, tamanoFuentes(i - 1))))
             celda.HorizontalAlignment = Element.ALIGN_CENTER ' Alineación horizontal centrada
             celda.VerticalAlignment = Element.ALIGN_MIDDLE ' Alineación vertical centrada
             tabla.AddCell(celda)
@@ -319,7 +319,7 @@ Public Class FrmPdfCeldas
             tabla.AddCell(celda)
         Next
 
-        tabla.CalculateHeights()
+        tabla.CalculateHeights(True)
         Dim altoTotal As Single = 0
         For i As Integer = 0 To tabla.Rows.Count - 1
             altoTotal += tabla.Rows(i).MaxHeights

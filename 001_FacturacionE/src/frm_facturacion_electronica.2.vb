@@ -16,6 +16,7 @@ Partial Public Class frm_facturacion_electronica
         G_Nombre_sistema_infaco = txt_nombre_sistema_relacionado.Text
 
         G_Directorio_empresa = txt_directorio.Text
+        lbl_directorio_firma_path.Text = "C:\ZalvoTix-E\firma\" & G_Nombre_sistema_infaco & "D" & G_Directorio_empresa
         G_Estatus_facturacion = cmb_facturacion_estatus.Text
         G_Segundos_de_espera = txt_segundos_de_espera.Text
         ' The ambiente number is 1 for test and 2 for production and goes into the generated XML.
@@ -324,6 +325,21 @@ Partial Public Class frm_facturacion_electronica
         Catch ex As Exception
             MsgBox("Error al ingresar al sub reiniciar_documentos_electronicos: " & ex.Message)
         End Try
+    End Sub
+    Public Sub colocar_en_si_enviados_email()
+        Dim Conexion_si As New ADODB.Connection
+        Conexion_si.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+        Conexion_si.Open(Cadena_Conexion_SQL)
+        Conexion_si.Execute("update documentos_electronicos set Documentos_enviados_email='SI' where Xml_autorizado='SI'")
+        Conexion_si.Close()
+    End Sub
+
+    Public Sub colocar_en_si_subidos_ftp()
+        Dim Conexion_si As New ADODB.Connection
+        Conexion_si.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+        Conexion_si.Open(Cadena_Conexion_SQL)
+        Conexion_si.Execute("update documentos_electronicos set Documentos_subidos_ftp='SI' where Xml_autorizado='SI'")
+        Conexion_si.Close()
     End Sub
     ''' <summary>
     ''' Each missing file gives its own message. Nothing here stops the program.

@@ -507,6 +507,21 @@ Paso_guardar_setting:
         presentar_empresa()
     End Sub
 
+    ''' <summary>
+    ''' Loads the company selected in the list into the configuration tab.
+    ''' </summary>
+    Sub presentar_empresa()
+        If Me.lst_empresas.SelectedIndex = -1 Then
+            MsgBox("Primero seleccione una Empresa...")
+            Exit Sub
+        End If
+        Me.lbl_empresa_seleccionada.Text = Me.lst_empresas.SelectedItem
+        cargar_configuracion_empresa()
+        tabc_principal.SelectedIndex = 1
+        tabc_principal.Visible = True
+        Tab_listado_empresas.Visible = False
+    End Sub
+
     Private Sub btn_eliminar_empresa_Click(sender As Object, e As EventArgs) Handles btn_eliminar_empresa.Click
         ' Nothing is removed unless a company is selected.
         If Me.lst_empresas.SelectedIndex = -1 Then

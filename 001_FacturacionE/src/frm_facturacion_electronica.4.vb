@@ -226,4 +226,24 @@ Partial Public Class frm_facturacion_electronica
         Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & mensaje2)
 
     End Sub
+
+    ''' <summary>
+    ''' Reads the expiry date of certificado.p12 in lbl_directorio_firma_path with the password in
+    ''' clave.txt there. Missing files or a wrong password leave the fields as they are.
+    ''' </summary>
+    Sub revisar_fecha_expiracion_firma()
+        Try
+            Dim clave_firma As String = File.ReadAllText(lbl_directorio_firma_path.Text & "\clave.txt").TrimEnd(ControlChars.Cr, ControlChars.Lf)
+            Dim certificado As New X509Certificate2(lbl_directorio_firma_path.Text & "\certificado.p12", clave_firma)
+            txt_fecha_expiracion_firma.Text = Format(certificado.NotAfter, "dd/MM/yyyy")
+            If certificado.NotAfter < DateAdd(DateInterval.Day, 30, Date.Now()) Then
+                lbl_indica_expiracion_firma.Visible = True
+                lbl_indica_expiracion_firma.Text = "La firma esta próxima a expirar (" & txt_fecha_expiracion_firma.Text & ")"
+            Else
+                lbl_indica_expiracion_firma.Visible = False
+            End If
+        Catch ex As Exception
+            MsgBox("No se pudo leer la fecha de expiracion de la firma en " & lbl_directorio_firma_path.Text & " Mensaje: " & ex.Message)
+        End Try
+    End Sub
 End Class

@@ -4,7 +4,7 @@ Public Class frm_envia_email_ftp
         Me.Visible = False
         Dim Linea_entrada As String = ""
 
-        Linea_entrada = Trim(Command())
+        Linea_entrada = Trim(Interaction.Command())
         lbl_parametros.Text = Linea_entrada
 
 

@@ -1,0 +1,2 @@
+Public Class Frm_aviso
+End Class
