@@ -1,0 +1,106 @@
+Imports System.Data.Odbc
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Each test starts from the sample database and the sample company's settings, in the current
+''' directory "/" that the installed programs run from, and gets its settings back afterwards.
+''' </summary>
+Public Class Entorno
+    Implements IDisposable
+
+    Public Const EMPRESA As String = "EJEMPLO"
+    Public Shared ReadOnly Raiz As String = "/C:/ZalvoTix-E"
+    Private Shared ReadOnly Registro As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), ".mono/registry/CurrentUser/software/vb and vba program settings/facturacion-e")
+    Private Shared ReadOnly Respaldo As String = Path.Combine(Path.GetTempPath(), "facturacion-e-ajustes")
+
+    Public Sub New()
+        Environment.CurrentDirectory = "/"
+        CopiarCarpeta(Registro, Respaldo)
+        Dim db As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../001_FacturacionE/db"))
+        For Each archivo As String In {"schema.sql", "datos_ejemplo.sql"}
+            For Each sentencia As String In File.ReadAllText(Path.Combine(db, archivo)).Split({";" & vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                If sentencia.Trim() <> "" Then Ejecutar(sentencia)
+            Next
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CopiarCarpeta(Respaldo, Registro)
+    End Sub
+
+    Private Shared Sub CopiarCarpeta(origen As String, destino As String)
+        If Directory.Exists(destino) Then Directory.Delete(destino, True)
+        My.Computer.FileSystem.CopyDirectory(origen, destino)
+    End Sub
+
+    Public Shared Function Conexion() As OdbcConnection
+        Dim c As New OdbcConnection("DSN=" & GetSetting("Facturacion-E", EMPRESA, "Nombre_odbc") & ";UID=sa;PWD=" & GetSetting("Facturacion-E", EMPRESA, "Clave_odbc"))
+        c.Open()
+        Return c
+    End Function
+
+    Public Shared Function Ejecutar(sql As String) As Object
+        Using c As OdbcConnection = Conexion(), comando As New OdbcCommand(sql, c)
+            Return comando.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>The value of one column of documentos_electronicos for an access key.</summary>
+    Public Shared Function Estado(columna As String, clave As String) As String
+        Return CStr(Ejecutar("select " & columna & " from documentos_electronicos where Clave_acceso='" & clave & "'"))
+    End Function
+
+    ''' <summary>Runs the Click handler of a control as a click on it does.</summary>
+    Public Shared Sub Clic(formulario As Form, control As String)
+        Invocar(formulario, control & "_Click", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Runs an event handler of the form, as the event does.</summary>
+    Public Shared Sub Invocar(formulario As Form, manejador As String, argumentos As EventArgs)
+        formulario.GetType().GetMethod(manejador, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(formulario, {formulario, argumentos})
+    End Sub
+
+    ''' <summary>The main window as configuration mode leaves it with the sample company chosen.</summary>
+    Public Shared Function Principal() As frm_facturacion_electronica
+        Dim f As New frm_facturacion_electronica
+        f.lst_empresas.Items.Add(EMPRESA)
+        f.lst_empresas.SelectedIndex = 0
+        Clic(f, "btn_modificar_empresa")
+        Return f
+    End Function
+End Class
+
+''' <summary>
+''' Answers the message and input boxes the program shows while a test runs: each message is
+''' recorded and answered with Respuesta; each input box gets the next text of Entradas.
+''' </summary>
+Public Class Dialogos
+    Implements IDisposable
+
+    Private WithEvents Reloj As New Timer With {.Interval = 100}
+    Public ReadOnly Mensajes As New List(Of String)
+    Public ReadOnly Entradas As New Queue(Of String)
+    Public Respuesta As DialogResult = DialogResult.OK
+
+    Public Sub New()
+        Reloj.Start()
+    End Sub
+
+    Private Sub Reloj_Tick(sender As Object, e As EventArgs) Handles Reloj.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Mensajes.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                f.DialogResult = Respuesta
+            ElseIf f.Controls.OfType(Of TextBox).Count = 1 AndAlso f.Controls.OfType(Of Button).Any(Function(b) b.Text = "Cancel") Then
+                f.Controls.OfType(Of TextBox).First().Text = If(Entradas.Count > 0, Entradas.Dequeue(), "")
+                f.DialogResult = DialogResult.OK
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Reloj.Dispose()
+    End Sub
+End Class
