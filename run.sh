@@ -19,12 +19,13 @@ FTP_USUARIO=facte
 FTP_CLAVE=Ftp.123
 FIRMA_CLAVE=Firma.123
 RAIZ=/C:/ZalvoTix-E
+RUTAS=/usr/local/lib/rutas_windows.so   # outside the tree: LD_PRELOAD takes no ":" in a path
 SERVICIOS=/var/tmp/facturacion-e   # mail received, FTP root, printed tickets
 export LANG=es_EC.UTF-8 MONO_IOMAP=all MONO_WINFORMS_XIM_STYLE=disabled DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
 
 instalar_paquetes() {
   local faltan=()
-  for p in mono-complete mariadb-server unixodbc odbc-mariadb xvfb xdotool imagemagick poppler-utils \
+  for p in gcc mono-complete mariadb-server unixodbc odbc-mariadb xvfb xdotool imagemagick poppler-utils \
            cups printer-driver-cups-pdf python3-aiosmtpd python3-pyftpdlib openssl; do
     dpkg -s "$p" >/dev/null 2>&1 || faltan+=("$p")
   done
@@ -38,17 +39,14 @@ compilar() {
   dotnet build Facturacion-E.slnx -nologo -v q
 }
 
-# Each program goes where the code looks for it. Mono starts a program named with backslashes
-# (Shell("C:\ZalvoTix-E\email_ftp.exe ...")) only when a file of that very name exists in the current
-# directory, so every launched program also gets a link named so in /.
+# Each program goes where the code looks for it. The programs run with rutas_windows.so preloaded,
+# which turns their C:\ZalvoTix-E\... paths into paths of this tree.
 instalar_programas() {
   mkdir -p "$RAIZ/FE" "$RAIZ/log" "$RAIZ/visor" "$RAIZ/configuraciones" "$RAIZ/respaldos"
+  gcc -shared -fPIC -O2 -o "$RUTAS" stubs/rutas_windows/rutas_windows.c -ldl
   cp -r 001_FacturacionE/src/bin/Debug/net48/. "$RAIZ/FE/"
   cp -r 002_RegistraErrorNube/src/bin/Debug/net48/. 003_firmarnuevo/src/bin/Debug/net48/. 004_emailftp/src/bin/Debug/net48/. "$RAIZ/"
   install -m 755 stubs/visor "$RAIZ/visor/visor"
-  for p in FE/Facturacion-E.exe Registra_Error_Nube.exe firmarnuevo.exe email_ftp.exe visor/visor; do
-    ln -sfn "$RAIZ/$p" "/C:\\ZalvoTix-E\\${p//\//\\}"
-  done
 }
 
 iniciar_servicios() {
@@ -113,13 +111,13 @@ accion=${1:-}
 case "$accion" in
   test)
     instalar_paquetes; compilar; instalar_programas; iniciar_servicios; ajustes_empresa
-    cd / && dotnet test "$FUENTES/Facturacion-E.slnx" --no-build -nologo
+    cd / && LD_PRELOAD=$RUTAS dotnet test "$FUENTES/Facturacion-E.slnx" --no-build -nologo
     ;;
   start)
     [ $# -ge 2 ] || { echo "usage: ./run.sh start <program> [arguments]"; exit 2; }
     instalar_paquetes; compilar; instalar_programas; iniciar_servicios; ajustes_empresa
     programa=$2; shift 2
-    cd / && exec mono "$RAIZ/$programa" "$@" </dev/null
+    cd / && LD_PRELOAD=$RUTAS exec mono "$RAIZ/$programa" "$@" </dev/null
     ;;
   *)
     echo "usage: ./run.sh test | ./run.sh start <program> [arguments]"; exit 2

@@ -4,7 +4,7 @@ Imports ZXing.Common
 ''' <summary>
 ''' Barcode images for the PDFs. The drawing is handed to ZXing.Net; each function returns the
 ''' bars as a Bitmap, with the text under them when MostrarTexto is set, turned by Rotacion degrees.
-''' ConMargen keeps the quiet zone around the bars and AltoGrande doubles their height.
+''' ConMargen keeps a quiet zone beside the bars and AltoGrande makes them 35 points high instead of 20.
 ''' </summary>
 Public Module BarCode
 
@@ -25,8 +25,8 @@ Public Module BarCode
 
     Private Function Dibujar(Valor As Object, Formato As BarcodeFormat, Opciones As EncodingOptions, MostrarTexto As Boolean, Rotacion As Single, ConMargen As Boolean, AltoGrande As Boolean) As System.Drawing.Bitmap
         Opciones.PureBarcode = Not MostrarTexto
-        Opciones.Margin = If(ConMargen, 10, 0)
-        Opciones.Height = If(AltoGrande, 80, 40)
+        Opciones.Margin = If(ConMargen, 5, 0)
+        Opciones.Height = If(AltoGrande, 35, 20)
         Dim escritor As New BarcodeWriter With {.Format = Formato, .Options = Opciones}
         Dim barras As System.Drawing.Bitmap = escritor.Write(CStr(Valor))
         If Rotacion = 0 Then Return barras

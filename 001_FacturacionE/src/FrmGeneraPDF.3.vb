@@ -486,4 +486,384 @@ Partial Public Class FrmGeneraPDF
 
     End Sub
 
+    ''' <summary>
+    ''' Saves the Code128 barcode of numerofac, drawn as pdfndebito draws it, as a JPEG in the PDF folder
+    ''' and returns its path.
+    ''' </summary>
+    Private Function imagen_codigo_barras(numerofac As String, tipo As String) As String
+        Dim archivo As String = G_Directorio_pdfs & "\" & "foto_" & tipo & ".jpg"
+        If System.IO.File.Exists(archivo) Then System.IO.File.Delete(archivo)
+        Dim rotation As Single = 0
+        If MaskedTextBox1.Text.Trim <> "" Then rotation = Convert.ToSingle(MaskedTextBox1.Text)
+        PictureBox1.Image = BarCode.Code128(numerofac, [Enum].Parse(GetType(Code128SubTypes), ComboBox1.Text), CheckBox1.Checked, rotation, True, True)
+        Using salida As New FileStream(archivo, FileMode.Create)
+            PictureBox1.Image.Save(salida, Imaging.ImageFormat.Jpeg)
+        End Using
+        Return archivo
+    End Function
+
+    ''' <summary>
+    ''' Writes G_Directorio_pdfs\numerofac.pdf on the page of pdfndebito: logo, barcode of the access
+    ''' key, document and company blocks, datos (up to five lines, a left and a right text each), the
+    ''' detail rows under columnas with a new page every 31 rows, notas (wrapped over the additional
+    ''' information), adicional, and totales (label and amount) on the last page. Every page repeats
+    ''' all but the totals. An existing PDF is never rewritten.
+    ''' </summary>
+    Private Sub escribir_pdf(numerofac As String, tipo As String, titulo As String, numeroautoriza As String, fechaautoriza As String,
+                             datos As List(Of String()), columnas As String(), posiciones As Single(), filas As List(Of String()),
+                             totales As List(Of String()), adicional As List(Of String), notas As List(Of String), Optional columna_reducida As Integer = -1)
+        Dim nombre_pdf As String = G_Directorio_pdfs & "\" & numerofac & ".pdf"
+        If System.IO.File.Exists(nombre_pdf) Then Exit Sub
+        Dim barras As String = imagen_codigo_barras(numerofac, tipo)
+        Using saveToStream As New FileStream(nombre_pdf, FileMode.Create, FileAccess.Write, FileShare.None)
+            Using document As New Document(PageSize.LETTER)
+                Using writer As PdfWriter = PdfWriter.GetInstance(document, saveToStream)
+                    document.Open()
+                    Dim cb As PdfContentByte = writer.DirectContent
+                    Dim bf As BaseFont = iTextSharp.text.FontFactory.GetFont(FontFactory.HELVETICA, 12, iTextSharp.text.Font.NORMAL).BaseFont
+                    Dim pagina As Action =
+                        Sub()
+                            If G_Logo_texto_ubicacion <> "" Then
+                                Dim logo As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(G_Logo_texto_ubicacion)
+                                logo.SetAbsolutePosition(20, 645)
+                                document.Add(logo)
+                            End If
+                            Dim codigo As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(barras)
+                            codigo.SetAbsolutePosition(270, 550)
+                            document.Add(codigo)
+                            cb.SaveState()
+                            cb.RoundRectangle(10, 550, 250, 80, 10)
+                            cb.Stroke()
+                            cb.RoundRectangle(265, 550, 335, 210, 10)
+                            cb.Stroke()
+                            cb.Rectangle(10, 480, 590, 60)
+                            cb.Stroke()
+                            cb.Rectangle(10, 30, 280, 75)
+                            cb.Stroke()
+                            cb.RestoreState()
+                            If notas.Count > 0 Then
+                                Dim bloque As New ColumnText(cb)
+                                bloque.SetSimpleColumn(New Phrase(String.Join(vbLf, notas), New iTextSharp.text.Font(bf, 6)), 15, 108, 395, 148, 7, Element.ALIGN_LEFT)
+                                bloque.Go()
+                            End If
+                            cb.BeginText()
+                            cb.SetFontAndSize(bf, 12)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "RUC: " & E_ruc_empresa, 270, 730, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, titulo, 270, 710, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "NUMERO DE AUTORIZACION", 270, 690, 0)
+                            cb.SetFontAndSize(bf, 8)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, numeroautoriza, 270, 670, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "FECHA HORA AUTORIZACION " & fechaautoriza, 270, 650, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, If(G_Ambiente = "Pruebas", "AMBIENTE: PRUEBAS", "AMBIENTE: PRODUCCION"), 270, 630, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "EMISION: NORMAL", 270, 610, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "CLAVE DE ACCESO", 270, 590, 0)
+                            cb.SetFontAndSize(bf, If(Len(E_nombre_empresa) > 45, 6, 8))
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, E_nombre_empresa, 15, 620, 0)
+                            cb.SetFontAndSize(bf, 8)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, E_ciudad_empresa, 15, 610, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "Dirección Matriz:", 15, 600, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, CultureInfo.CurrentCulture.TextInfo.ToTitleCase(E_direccion_empresa.ToLower), 15, 590, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "TELEFONO: " & E_telefono_empresa, 15, 580, 0)
+                            Select Case G_Tipo_empresa.Trim
+                                Case "ESPECIAL"
+                                    cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "Contribuyente Régimen Especial " & G_numero_artesanal, 15, 571, 0)
+                                Case "GENERAL"
+                                    cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "Contribuyente Régimen General " & G_numero_artesanal, 15, 571, 0)
+                                Case "RIMPE EMPRENDEDORES"
+                                    cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "Contribuyente Régimen RIMPE EMPRENDEDORES " & G_numero_artesanal, 15, 571, 0)
+                                Case "RIMPE NEGOCIOS POPULARES"
+                                    cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "Contribuyente Negocio Popular - Régimen RIMPE " & G_numero_artesanal, 15, 571, 0)
+                            End Select
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "Obligado a llevar Contabilidad: " & G_Obligado_contabilidad, 15, 562, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, frm_facturacion_electronica.txt_texto_agente_retencion.Text, 15, 553, 0)
+                            For i As Integer = 0 To Math.Min(datos.Count, 5) - 1
+                                cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, datos(i)(0), 15, 532 - i * 10, 0)
+                                cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, datos(i)(1), 330, 532 - i * 10, 0)
+                            Next
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "Si usted no recibe su documento electrónico en su email en 48 horas por favor visite " & IIf(G_Web_descarga.Trim = "", "http://www.sri.gob.ec", G_Web_descarga.Trim) & " para descargarlo...", 15, 483, 0)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "INFORMACION ADICIONAL  ", 25, 95, 0)
+                            For i As Integer = 0 To Math.Min(adicional.Count, 6) - 1
+                                cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, adicional(i), 25, 85 - i * 10, 0)
+                            Next
+                            cb.SetFontAndSize(bf, 6)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "Documento Generado en Sistemas INFACO de www.proveedor.example", 5, 5, 0)
+                            cb.SetFontAndSize(bf, 8)
+                            For i As Integer = 0 To columnas.Length - 1
+                                cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, columnas(i), posiciones(i), 460, 0)
+                            Next
+                        End Sub
+                    pagina()
+                    Dim linea As Single = 450
+                    Dim contador_linea As Integer = 0
+                    For Each fila As String() In filas
+                        If contador_linea > 30 Then
+                            cb.EndText()
+                            document.NewPage()
+                            pagina()
+                            linea = 450
+                            contador_linea = 0
+                        End If
+                        For i As Integer = 0 To fila.Length - 1
+                            If i = columna_reducida Then cb.SetFontAndSize(bf, 6)
+                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, fila(i), posiciones(i), linea, 0)
+                            cb.SetFontAndSize(bf, 8)
+                        Next
+                        linea -= 10
+                        contador_linea += 1
+                    Next
+                    For i As Integer = 0 To totales.Count - 1
+                        cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, totales(i)(0), 400, 100 - i * 10, 0)
+                        cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, totales(i)(1), 600, 100 - i * 10, 0)
+                    Next
+                    cb.EndText()
+                    document.Close()
+                End Using
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>Opens the header row of a document; without it no PDF is written.</summary>
+    Private Function abrir_cabecera(sql As String, conexion As Connection, numero As String) As Recordset
+        Dim rs As Recordset = AbreRecordsetPorRefegreso(sql, conexion, numero)
+        If rs.EOF Then Throw New Exception("No se encontro el documento " & numero & " con: " & sql)
+        Return rs
+    End Function
+
+    ''' <summary>The text of a database value: "" for NULL, dates as dd/MM/yyyy.</summary>
+    Private Shared Function texto(valor As Object) As String
+        If IsDBNull(valor) OrElse valor Is Nothing Then Return ""
+        If TypeOf valor Is Date Then Return Format(valor, "dd/MM/yyyy")
+        Return Trim(CStr(valor))
+    End Function
+
+    ''' <summary>The e-mail without the hidden copies of G_emails_reenvio_invisibles.</summary>
+    Private Shared Function correo_visible(valor As Object) As String
+        If G_emails_reenvio_invisibles <> "" Then Return texto(valor).Replace(G_emails_reenvio_invisibles, "")
+        Return texto(valor)
+    End Function
+
+    Private Function abrir_conexion() As Connection
+        Dim cn As New ADODB.Connection
+        cn.CursorLocation = CursorLocationEnum.adUseClient
+        cn.Open(Cadena_Conexion_SQL)
+        Return cn
+    End Function
+
+    ''' <summary>Runs one PDF generator, logs its error, then hands over to the main window as pdfndebito does.</summary>
+    Private Sub generar_pdf(generador As Action, codigo As String)
+        Try
+            generador()
+        Catch ex As Exception
+            My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
+            My.Computer.FileSystem.WriteAllText("C:\ZalvoTix-E\log\log-Facturacion-E-" + CStr(Now.Year) + "-" + CStr(Now.Month) + "-" + CStr(Now.Day) + "-" + Now.ToString("hh.mm.ss") + ".txt", codigo + vbCrLf + ex.Message + vbCrLf + ex.StackTrace, True)
+        End Try
+        If global_parametro_clave_acceso_a_generar_pdf <> "" Then
+            frm_facturacion_electronica.Timer_presenta_pdf.Enabled = True
+            frm_facturacion_electronica.Timer_finaliza.Enabled = True
+            Me.Hide()
+        End If
+        Close()
+    End Sub
+
+    Public Sub pdffactura(numerofac As String, factura As String, numeroautoriza As String, fechaautoriza As String, horaautoriza As String)
+        generar_pdf(
+            Sub()
+                Dim cn As Connection = abrir_conexion()
+                Dim cab As Recordset = abrir_cabecera("select CAB.*,CLI.NOMBRE,cli.telefono,cli.direccion,cli.email,pag.descripcion as formapago from egresocab CAB inner join CLIENTES CLI on CLI.RUC=CAB.CLIENTE left join tipospagosSRI pag on pag.codigo=CAB.tipopagosri where CAB.refegreso=?", cn, factura)
+                Dim datos As New List(Of String()) From {
+                    New String() {"Razon Social: " & texto(cab.Fields("NOMBRE").Value), "RUC/CI:  " & texto(cab.Fields("CLIENTE").Value)},
+                    New String() {"FECHA DE EMISION:  " & texto(cab.Fields("FECHA").Value), "GUIA DE REMISION: " & texto(cab.Fields("guiaremision").Value)}}
+                Dim adicional As New List(Of String) From {
+                    "Dirección: " & texto(cab.Fields("direccion").Value), "Telefono:   " & texto(cab.Fields("TELEFONO").Value),
+                    "Email: " & correo_visible(cab.Fields("email").Value), "Forma de pago: " & texto(cab.Fields("tipopagosri").Value) & " " & texto(cab.Fields("formapago").Value)}
+                Dim vendedor As String = buscar_vendedor(factura)
+                If vendedor <> "" Then adicional.Add(vendedor)
+                ' The invoice description goes at the end, a line per "+" part, 120 characters a line and two lines a part.
+                Dim notas As New List(Of String)
+                If G_imprimir_descripcion_pdf Then
+                    For Each parte As String In texto(cab.Fields("descripcion").Value).Split("+"c)
+                        If parte.Trim <> "" Then notas.Add(Mid(parte.Trim, 1, 120) & If(Len(parte.Trim) > 120, vbLf & Mid(parte.Trim, 121, 120), ""))
+                    Next
+                End If
+                If G_texto_debo_pagare.Trim <> "" Then notas.Add(G_texto_debo_pagare.Trim)
+                If G_incluir_descargo_informe_crediticio Then notas.Add(G_texto_informe_crediticio.Replace("(Empresa)", E_nombre_empresa))
+                Dim propina As Double = buscar_valores_propina("valor", factura)
+                Dim iva As String = Val(E_iva_empresa) & "%"
+                Dim totales As New List(Of String()) From {
+                    New String() {"SUBTOTAL " & iva, Format(cab.Fields("tsubtotalconiva").Value, "0.00")},
+                    New String() {"SUBTOTAL 0%", Format(cab.Fields("tsubtotalsiniva").Value, "0.00")},
+                    New String() {"DESCUENTO", Format(cab.Fields("descuento").Value, "0.00")},
+                    New String() {"VALOR IVA " & iva, Format(cab.Fields("tvaloriva").Value, "0.00")},
+                    New String() {"PROPINA", Format(propina, "0.00")},
+                    New String() {"VALOR TOTAL", Format(cab.Fields("tsubtotalconiva").Value + cab.Fields("tsubtotalsiniva").Value + cab.Fields("tvaloriva").Value + propina, "0.00")}}
+                cab.Close()
+                ' campo_codigo_alterno names a column of productos printed as the code when it holds one.
+                Dim alterno As String = ""
+                If G_campo_codigo_alterno.Trim <> "" Then alterno = ", pro.[" & Replace(G_campo_codigo_alterno.Trim, "]", "]]") & "] as codigo_alterno"
+                Dim det As Recordset = AbreRecordsetPorRefegreso("select det.*, pro.descripcion as descripcion_producto, pro.unidad" & alterno & " from egresodet det left join productos pro on pro.codigo=det.codigo and pro.cbodega=det.bodegas where det.refegreso=? order by det.ordenitem", cn, factura)
+                Dim decimales As String = "0." & New String("0"c, Math.Max(CInt(Val(G_numero_decimales_en_precio)), 2))
+                Dim filas As New List(Of String())
+                Do While det.EOF = False
+                    Dim descripcion As String = texto(det.Fields("descripcionp").Value)
+                    If descripcion = "" Then descripcion = texto(det.Fields("descripcion_producto").Value)
+                    If G_incluir_unidades_en_descripcion = "SI" AndAlso texto(det.Fields("unidad").Value) <> "" Then descripcion = descripcion & " (" & texto(det.Fields("unidad").Value) & ")"
+                    If G_cortar_caracteres_descripcion_pdf > 0 Then descripcion = Mid(descripcion, 1, G_cortar_caracteres_descripcion_pdf)
+                    Dim codigo As String = texto(det.Fields("codigo").Value)
+                    If alterno <> "" AndAlso texto(det.Fields("codigo_alterno").Value) <> "" Then codigo = texto(det.Fields("codigo_alterno").Value)
+                    Dim cantidad As Double = det.Fields("cantidad").Value
+                    Dim antes As Double = det.Fields("valorantesdesc").Value
+                    Dim precio As Double = det.Fields("precio").Value
+                    filas.Add({codigo, Format(cantidad, "0.00"), descripcion, Format(antes, decimales), Format(cantidad * (antes - precio), "0.00"), Format(cantidad * precio, "0.00")})
+                    det.MoveNext()
+                Loop
+                det.Close()
+                cn.Close()
+                escribir_pdf(numerofac, "FA", "FACTURA N." & factura, numeroautoriza, fechaautoriza, datos,
+                             New String() {"CODIGO", "CANT.", "DESCRIPCION", "P.UNITARIO", "DESC.", "P.TOTAL"}, {15, 80, 120, 420, 490, 550}, filas, totales, adicional, notas,
+                             If(G_reducir_fuente_descripcion_pdf, 2, -1))
+            End Sub, "Genera PDF FA desde Facturacion-E.exe")
+    End Sub
+
+    Public Sub pdfncredito(numerofac As String, nota As String, numeroautoriza As String, fechaautoriza As String, horaautoriza As String)
+        generar_pdf(
+            Sub()
+                Dim cn As Connection = abrir_conexion()
+                Dim cab As Recordset = abrir_cabecera("select CAB.*,CLI.NOMBRE,cli.telefono,cli.direccion,cli.email from notacreditocab CAB inner join CLIENTES CLI on CLI.RUC=CAB.CLIENTE where CAB.refegreso=?", cn, nota)
+                Dim datos As New List(Of String()) From {
+                    New String() {"Razon Social: " & texto(cab.Fields("NOMBRE").Value), "RUC/CI:  " & texto(cab.Fields("CLIENTE").Value)},
+                    New String() {"FECHA DE EMISION:  " & texto(cab.Fields("FECHA").Value), ""},
+                    New String() {"COMPROBANTE QUE SE MODIFICA: FACTURA " & texto(cab.Fields("factura").Value), "FECHA EMISION (COMPROBANTE A MODIFICAR): " & texto(cab.Fields("fechafactura").Value)},
+                    New String() {"RAZON DE MODIFICACION: " & texto(cab.Fields("motivo").Value), ""}}
+                Dim adicional As New List(Of String) From {
+                    "Dirección: " & texto(cab.Fields("direccion").Value), "Telefono:   " & texto(cab.Fields("TELEFONO").Value), "Email: " & correo_visible(cab.Fields("email").Value)}
+                Dim iva As String = Val(E_iva_empresa) & "%"
+                Dim totales As New List(Of String()) From {
+                    New String() {"SUBTOTAL " & iva, Format(cab.Fields("tsubtotalconiva").Value, "0.00")},
+                    New String() {"SUBTOTAL 0%", Format(cab.Fields("tsubtotalsiniva").Value, "0.00")},
+                    New String() {"VALOR IVA " & iva, Format(cab.Fields("tvaloriva").Value, "0.00")},
+                    New String() {"VALOR TOTAL", Format(cab.Fields("tsubtotalconiva").Value + cab.Fields("tsubtotalsiniva").Value + cab.Fields("tvaloriva").Value, "0.00")}}
+                cab.Close()
+                Dim det As Recordset = AbreRecordsetPorRefegreso("select det.*, pro.descripcion as descripcion_producto from notacreditodet det left join productos pro on pro.codigo=det.codigo where det.refegreso=? order by det.ordenitem", cn, nota)
+                Dim filas As New List(Of String())
+                Do While det.EOF = False
+                    Dim descripcion As String = texto(det.Fields("descripcionp").Value)
+                    If descripcion = "" Then descripcion = texto(det.Fields("descripcion_producto").Value)
+                    filas.Add({texto(det.Fields("codigo").Value), Format(det.Fields("cantidad").Value, "0.00"), descripcion, Format(det.Fields("precio").Value, "0.00"), Format(det.Fields("precio").Value * det.Fields("cantidad").Value, "0.00")})
+                    det.MoveNext()
+                Loop
+                det.Close()
+                cn.Close()
+                escribir_pdf(numerofac, "NC", "NOTA DE CREDITO N." & nota, numeroautoriza, fechaautoriza, datos,
+                             New String() {"CODIGO", "CANT.", "DESCRIPCION", "P.UNITARIO", "P.TOTAL"}, {15, 80, 150, 450, 550}, filas, totales, adicional, New List(Of String))
+            End Sub, "Genera PDF NC desde Facturacion-E.exe")
+    End Sub
+
+    ''' <summary>
+    ''' One generator for the three retentions; tabla tells them apart as the XML step does:
+    ''' INGRESOCAB (purchase), LCOMPRACAB (purchase settlement), INGRESONVCAB (sales note received).
+    ''' </summary>
+    Public Sub pdfretencion(numerofac As String, retencion As String, numeroautoriza As String, fechaautoriza As String, horaautoriza As String, tabla As String)
+        generar_pdf(
+            Sub()
+                Dim cn As Connection = abrir_conexion()
+                Dim cab As Recordset = abrir_cabecera("select CAB.*,PRO.NOMBRE,pro.telefono,pro.direccion,pro.email from " & tabla & " CAB inner join PROVEEDORES PRO on PRO.RUC=CAB.PROVEEDOR where CAB.numeroretencion=?", cn, retencion)
+                Dim comprobante As String = nombre_comprobante(texto(cab.Fields("tipodocumento").Value))
+                Dim documento As String = texto(cab.Fields("documento").Value)
+                Dim fecha_documento As String = texto(cab.Fields("fechadocumento").Value)
+                Dim datos As New List(Of String()) From {
+                    New String() {"Razon Social: " & texto(cab.Fields("NOMBRE").Value), "RUC/CI:  " & texto(cab.Fields("PROVEEDOR").Value)},
+                    New String() {"FECHA DE EMISION:  " & texto(cab.Fields("FECHA").Value), ""},
+                    New String() {"COMPROBANTE: " & comprobante & " " & documento, "FECHA EMISION COMPROBANTE: " & fecha_documento}}
+                Dim adicional As New List(Of String) From {
+                    "Dirección: " & texto(cab.Fields("direccion").Value), "Telefono:   " & texto(cab.Fields("TELEFONO").Value), "Email: " & correo_visible(cab.Fields("email").Value)}
+                Dim ejercicio As String = Format(cab.Fields("FECHA").Value, "MM/yyyy")
+                cab.Close()
+                Dim det As Recordset = AbreRecordsetPorRefegreso("select * from retencionesdet where numeroretencion=?", cn, retencion)
+                Dim filas As New List(Of String())
+                Dim total As Double = 0
+                Do While det.EOF = False
+                    filas.Add({comprobante, documento, fecha_documento, ejercicio, Format(det.Fields("baseimponible").Value, "0.00"),
+                               If(texto(det.Fields("codigo").Value) = "1", "RENTA ", "IVA ") & texto(det.Fields("codigoretencion").Value),
+                               Format(det.Fields("porcentaje").Value, "0.00"), Format(det.Fields("valor").Value, "0.00")})
+                    total += det.Fields("valor").Value
+                    det.MoveNext()
+                Loop
+                det.Close()
+                cn.Close()
+                escribir_pdf(numerofac, "RE", "COMPROBANTE DE RETENCION N." & retencion, numeroautoriza, fechaautoriza, datos,
+                             New String() {"COMPROBANTE", "NUMERO", "FECHA EMISION", "EJERCICIO", "BASE IMPONIBLE", "IMPUESTO", "% RET.", "VALOR"}, {15, 105, 190, 260, 310, 390, 480, 550},
+                             filas, New List(Of String()) From {New String() {"TOTAL RETENIDO", Format(total, "0.00")}}, adicional, New List(Of String))
+            End Sub, "Genera PDF RE desde Facturacion-E.exe")
+    End Sub
+
+    ''' <summary>The name of a supporting document by its SRI code: 01 invoice, 02 sales note, 03 purchase settlement.</summary>
+    Private Shared Function nombre_comprobante(codigo As String) As String
+        Select Case codigo
+            Case "02" : Return "NOTA DE VENTA"
+            Case "03" : Return "LIQUIDACION DE COMPRA"
+            Case Else : Return "FACTURA"
+        End Select
+    End Function
+
+    Public Sub pdfguiaremision(numerofac As String, guia As String, numeroautoriza As String, fechaautoriza As String, horaautoriza As String)
+        generar_pdf(
+            Sub()
+                Dim cn As Connection = abrir_conexion()
+                Dim cab As Recordset = abrir_cabecera("select GUI.*,FAC.cliente,CLI.NOMBRE,cli.telefono,cli.direccion,cli.email from guiaderemision GUI inner join egresocab FAC on FAC.refegreso=GUI.factura inner join CLIENTES CLI on CLI.RUC=FAC.CLIENTE where GUI.numguia=?", cn, guia)
+                Dim datos As New List(Of String()) From {
+                    New String() {"Transportista: " & texto(cab.Fields("razonsocialtransportista").Value), "RUC/CI:  " & texto(cab.Fields("ructransportista").Value)},
+                    New String() {"Placa: " & texto(cab.Fields("placa").Value), "Punto de partida: " & texto(cab.Fields("dirpartida").Value)},
+                    New String() {"Fecha inicio transporte: " & texto(cab.Fields("fechainicio").Value), "Fecha fin transporte: " & texto(cab.Fields("fechafin").Value)},
+                    New String() {"Destinatario: " & texto(cab.Fields("NOMBRE").Value), "RUC/CI:  " & texto(cab.Fields("cliente").Value)},
+                    New String() {"Destino: " & texto(cab.Fields("dirllegada").Value), "Motivo: " & texto(cab.Fields("motivo").Value) & "  Factura: " & texto(cab.Fields("factura").Value)}}
+                Dim adicional As New List(Of String) From {
+                    "Dirección: " & texto(cab.Fields("direccion").Value), "Telefono:   " & texto(cab.Fields("TELEFONO").Value), "Email: " & correo_visible(cab.Fields("email").Value)}
+                Dim factura As String = texto(cab.Fields("factura").Value)
+                cab.Close()
+                Dim det As Recordset = AbreRecordsetPorRefegreso("select det.*, pro.descripcion as descripcion_producto from egresodet det left join productos pro on pro.codigo=det.codigo and pro.cbodega=det.bodegas where det.refegreso=? order by det.ordenitem", cn, factura)
+                Dim filas As New List(Of String())
+                Do While det.EOF = False
+                    Dim descripcion As String = texto(det.Fields("descripcionp").Value)
+                    If descripcion = "" Then descripcion = texto(det.Fields("descripcion_producto").Value)
+                    filas.Add({texto(det.Fields("codigo").Value), Format(det.Fields("cantidad").Value, "0.00"), descripcion})
+                    det.MoveNext()
+                Loop
+                det.Close()
+                cn.Close()
+                escribir_pdf(numerofac, "GR", "GUIA DE REMISION N." & guia, numeroautoriza, fechaautoriza, datos,
+                             New String() {"CODIGO", "CANT.", "DESCRIPCION"}, {15, 80, 150}, filas, New List(Of String()), adicional, New List(Of String))
+            End Sub, "Genera PDF GR desde Facturacion-E.exe")
+    End Sub
+
+    Public Sub pdflcompra(numerofac As String, liquidacion As String, numeroautoriza As String, fechaautoriza As String, horaautoriza As String)
+        generar_pdf(
+            Sub()
+                Dim cn As Connection = abrir_conexion()
+                Dim cab As Recordset = abrir_cabecera("select CAB.*,PRO.NOMBRE,pro.telefono,pro.direccion,pro.email from lcompracab CAB inner join PROVEEDORES PRO on PRO.RUC=CAB.PROVEEDOR where CAB.documento=?", cn, liquidacion)
+                Dim datos As New List(Of String()) From {
+                    New String() {"Razon Social: " & texto(cab.Fields("NOMBRE").Value), "RUC/CI:  " & texto(cab.Fields("PROVEEDOR").Value)},
+                    New String() {"FECHA DE EMISION:  " & texto(cab.Fields("FECHA").Value), ""}}
+                Dim adicional As New List(Of String) From {
+                    "Dirección: " & texto(cab.Fields("direccion").Value), "Telefono:   " & texto(cab.Fields("TELEFONO").Value), "Email: " & correo_visible(cab.Fields("email").Value)}
+                cab.Close()
+                Dim det As Recordset = AbreRecordsetPorRefegreso("select * from lcompradet where documento=? order by ordenitem", cn, liquidacion)
+                Dim filas As New List(Of String())
+                Dim con_iva, sin_iva As Double
+                Do While det.EOF = False
+                    Dim subtotal As Double = det.Fields("precio").Value * det.Fields("cantidad").Value
+                    If texto(det.Fields("conosiniva").Value) = "S" Then con_iva += subtotal Else sin_iva += subtotal
+                    filas.Add({texto(det.Fields("codigo").Value), Format(det.Fields("cantidad").Value, "0.00"), texto(det.Fields("descripcionp").Value), Format(det.Fields("precio").Value, "0.00"), Format(subtotal, "0.00")})
+                    det.MoveNext()
+                Loop
+                det.Close()
+                cn.Close()
+                Dim iva As String = Val(E_iva_empresa) & "%"
+                Dim valor_iva As Double = Math.Round(con_iva * Val(E_iva_empresa) / 100, 2)
+                escribir_pdf(numerofac, "LC", "LIQUIDACION DE COMPRA N." & liquidacion, numeroautoriza, fechaautoriza, datos,
+                             New String() {"CODIGO", "CANT.", "DESCRIPCION", "P.UNITARIO", "P.TOTAL"}, {15, 80, 150, 450, 550}, filas,
+                             New List(Of String()) From {New String() {"SUBTOTAL " & iva, Format(con_iva, "0.00")}, New String() {"SUBTOTAL 0%", Format(sin_iva, "0.00")}, New String() {"VALOR IVA " & iva, Format(valor_iva, "0.00")}, New String() {"VALOR TOTAL", Format(con_iva + sin_iva + valor_iva, "0.00")}},
+                             adicional, New List(Of String))
+            End Sub, "Genera PDF LC desde Facturacion-E.exe")
+    End Sub
+
 End Class

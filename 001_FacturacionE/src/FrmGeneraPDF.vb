@@ -40,4 +40,27 @@ Partial Public Class FrmGeneraPDF
         RbtCode128.Checked = True
         Timer1.Enabled = True
     End Sub
+
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        Timer1.Enabled = False
+        ' TextBox6 holds the code of the document type; the retentions differ in the table they live in.
+        Select Case TextBox6.Text
+            Case "FA"
+                pdffactura(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text)
+            Case "NC"
+                pdfncredito(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text)
+            Case "RE"
+                pdfretencion(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text, "INGRESOCAB")
+            Case "RE1"
+                pdfretencion(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text, "LCOMPRACAB")
+            Case "RE2"
+                pdfretencion(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text, "INGRESONVCAB")
+            Case "GR"
+                pdfguiaremision(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text)
+            Case "LC"
+                pdflcompra(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text)
+            Case "ND"
+                pdfndebito(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text)
+        End Select
+    End Sub
 End Class

@@ -156,4 +156,23 @@ salir:
 
     End Sub
 
+    Private Sub Timer_presenta_pdf_Tick(sender As Object, e As EventArgs) Handles Timer_presenta_pdf.Tick
+        ' PDF mode: the PDF that FrmGeneraPDF has just written is opened as Load opens an existing one.
+        Timer_presenta_pdf.Enabled = False
+        If System.IO.File.Exists(Variables_Globales.G_Acrobat_reader_ubicacion) Then
+            Shell(Variables_Globales.G_Acrobat_reader_ubicacion & " " & Variables_Globales.G_Directorio_pdfs & "\" & global_parametro_clave_acceso_a_generar_pdf & ".pdf", vbMaximizedFocus)
+        Else
+            Dim Proceso = New Process()
+            Proceso.StartInfo.FileName = Variables_Globales.G_Directorio_pdfs & "\" & global_parametro_clave_acceso_a_generar_pdf & ".pdf"
+            Proceso.StartInfo.UseShellExecute = True
+            Proceso.StartInfo.RedirectStandardOutput = False
+            Proceso.Start()
+            Proceso.Dispose()
+        End If
+    End Sub
+
+    Private Sub Timer_finaliza_Tick(sender As Object, e As EventArgs) Handles Timer_finaliza.Tick
+        End
+    End Sub
+
 End Class

@@ -64,9 +64,10 @@ Public Class ConfiguracionTests
     <Fact>
     Public Sub Agente_de_retencion_sin_numero_de_resolucion_no_se_guarda()
         Using d As New Dialogos, f As frm_facturacion_electronica = Entorno.Principal()
+            Dim antes As String = GetSetting("Facturacion-E", Entorno.EMPRESA, "texto_agente_retencion", "")
             f.txt_texto_agente_retencion.Text = "Agente de retención"
             Entorno.Clic(f, "btn_guardar_parametros")
-            Assert.Equal("", GetSetting("Facturacion-E", Entorno.EMPRESA, "texto_agente_retencion", ""))
+            Assert.Equal(antes, GetSetting("Facturacion-E", Entorno.EMPRESA, "texto_agente_retencion", ""))
             Assert.Contains(d.Mensajes, Function(m) m.StartsWith("El formato debe ser"))
         End Using
     End Sub

@@ -1,0 +1,118 @@
+''' <summary>The PDF of each document type, written through FrmGeneraPDF as the pipeline starts it.</summary>
+Public Class PdfTests
+    Implements IDisposable
+
+    Private ReadOnly Base As New Entorno
+    Private ReadOnly Dialogos As New Dialogos
+    Private ReadOnly Principal As frm_facturacion_electronica
+
+    Public Sub New()
+        Principal = Entorno.Principal()
+        For Each pdf As String In Directory.GetFiles(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs")
+            File.Delete(pdf)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Principal.Dispose()
+        Dialogos.Dispose()
+        Base.Dispose()
+    End Sub
+
+    ''' <summary>Runs FrmGeneraPDF as step 1 of the pipeline fills it; returns the PDF's text, "" when none was written.</summary>
+    Public Shared Function Generar(clave As String, numero As String, tipo As String) As String
+        Using fr As New FrmGeneraPDF
+            fr.TextBox1.Text = clave
+            fr.TextBox2.Text = numero
+            fr.TextBox3.Text = clave
+            fr.TextBox4.Text = Date.Now
+            fr.TextBox5.Text = clave
+            fr.TextBox6.Text = tipo
+            fr.TextBox7.Text = "NO"
+            Entorno.Invocar(fr, "FrmGeneraPDF_Load", EventArgs.Empty)
+            Entorno.Invocar(fr, "Timer1_Tick", EventArgs.Empty)
+        End Using
+        Return TextoPdf(clave)
+    End Function
+
+    Public Shared Function TextoPdf(clave As String) As String
+        Dim pdf As String = Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/" & clave & ".pdf"
+        If Not File.Exists(pdf) Then Return ""
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim texto As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return texto
+    End Function
+
+    <Fact>
+    Public Sub Factura_con_cliente_detalle_descuento_propina_y_codigo_de_barras()
+        Principal.chk_reducir_fuente_descripcion_pdf.Checked = True
+        Principal.cmb_numero_decimales_en_precio.Text = "3"
+        Principal.txt_campo_codigo_alterno.Text = "codigoalterno"
+        Principal.txt_texto_debo_pagare.Text = "Debo y pagare a la orden"
+        Principal.cargar_configuracion_a_variables_globales()
+        Dim texto As String = Generar("0112202601179001122300110010010000000011234567818", "001-001-000000001", "FA")
+        Assert.Contains("FACTURA N.001-001-000000001", texto)
+        Assert.Contains("JUAN PEREZ", texto)
+        Assert.Contains("7861234500011", texto)
+        Assert.Matches("CUADERNO UNIVERSITARIO 100 HOJAS \(UNIDAD\)\s+5,250\s+1,00\s+20,00", texto)
+        Assert.Matches("PROPINA\s+2,00", texto)
+        Assert.Matches("VALOR TOTAL\s+37,00", texto)
+        Assert.Contains("Debo y pagare a la orden", texto)
+        Assert.Contains("CARLOS RUIZ", texto)
+        Assert.True(File.Exists(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/foto_FA.jpg"))
+        Assert.Contains("/Subtype/Image", File.ReadAllText(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/0112202601179001122300110010010000000011234567818.pdf").Replace(" ", ""))
+    End Sub
+
+    <Fact>
+    Public Sub Nota_de_credito_con_la_factura_que_modifica()
+        Dim texto As String = Generar("0112202604179001122300110010010000000011234567817", "001-001-000000001", "NC")
+        Assert.Contains("NOTA DE CREDITO N.001-001-000000001", texto)
+        Assert.Contains("COMPROBANTE QUE SE MODIFICA: FACTURA 001-001-000000001", texto)
+        Assert.Matches("VALOR TOTAL\s+5,75", texto)
+    End Sub
+
+    <Fact>
+    Public Sub Retenciones_de_las_tres_tablas()
+        Dim compra As String = Generar("0112202607179001122300110010010000000011234567816", "001-001-000000001", "RE")
+        Assert.Contains("SUMINISTROS ANDINOS S.A.", compra)
+        Assert.Matches("TOTAL RETENIDO\s+12,50", compra)
+        Dim liquidacion As String = Generar("0112202607179001122300110010010000000021234567811", "001-001-000000002", "RE1")
+        Assert.Contains("COMPROBANTE: LIQUIDACION DE COMPRA 001-001-000000001", liquidacion)
+        Assert.Matches("TOTAL RETENIDO\s+5,00", liquidacion)
+        Dim nota_venta As String = Generar("0112202607179001122300110010010000000031234567817", "001-001-000000003", "RE2")
+        Assert.Contains("COMPROBANTE: NOTA DE VENTA 001-001-000000321", nota_venta)
+    End Sub
+
+    <Fact>
+    Public Sub Guia_de_remision_con_transportista_y_mercaderia_de_la_factura()
+        Dim texto As String = Generar("0112202606179001122300110010010000000011234567811", "001-001-000000001", "GR")
+        Assert.Contains("GUIA DE REMISION N.001-001-000000001", texto)
+        Assert.Contains("TRANSPORTES RAPIDOS S.A.", texto)
+        Assert.Contains("SERVICIO DE TRANSPORTE LOCAL", texto)
+    End Sub
+
+    <Fact>
+    Public Sub Liquidacion_de_compra_suma_sin_iva()
+        Dim texto As String = Generar("0112202603179001122300110010010000000011234567810", "001-001-000000001", "LC")
+        Assert.Contains("LIQUIDACION DE COMPRA N.001-001-000000001", texto)
+        Assert.Matches("SUBTOTAL 0%\s+50,00", texto)
+        Assert.Matches("VALOR TOTAL\s+50,00", texto)
+    End Sub
+
+    <Fact>
+    Public Sub Documento_sin_registro_no_escribe_pdf_y_deja_log()
+        Dim antes As Integer = Directory.GetFiles(Entorno.Raiz & "/log").Length
+        Assert.Equal("", Generar("0112202601179001122300110010010000000991234567811", "001-001-000000099", "FA"))
+        Assert.True(Directory.GetFiles(Entorno.Raiz & "/log").Length > antes OrElse
+                    Directory.GetFiles(Entorno.Raiz & "/log").Any(Function(l) File.ReadAllText(l).Contains("001-001-000000099")))
+    End Sub
+
+    <Fact>
+    Public Sub Pdf_existente_no_se_reescribe()
+        Dim pdf As String = Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/0112202604179001122300110010010000000011234567817.pdf"
+        File.WriteAllText(pdf, "anterior")
+        Generar("0112202604179001122300110010010000000011234567817", "001-001-000000001", "NC")
+        Assert.Equal("anterior", File.ReadAllText(pdf))
+    End Sub
+End Class
