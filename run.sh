@@ -46,6 +46,10 @@ instalar_programas() {
   gcc -shared -fPIC -O2 -o "$RUTAS" stubs/rutas_windows/rutas_windows.c -ldl
   cp -r 001_FacturacionE/src/bin/Debug/net48/. "$RAIZ/FE/"
   cp -r 002_RegistraErrorNube/src/bin/Debug/net48/. 003_firmarnuevo/src/bin/Debug/net48/. 004_emailftp/src/bin/Debug/net48/. "$RAIZ/"
+  cp -r stubs/firmador/bin/Debug/net48/. stubs/envia_comprobante/bin/Debug/net48/. stubs/actualiza_registro/bin/Debug/net48/. "$RAIZ/"
+  cp "$RAIZ/envia_comprobante.exe" "$RAIZ/envia_comprobante_manualmente.exe"
+  chmod +x "$RAIZ"/*.exe "$RAIZ"/FE/*.exe   # Mono starts only an executable file
+  install -m 755 stubs/firmarnuevo.jar "$RAIZ/firmarnuevo.jar"
   install -m 755 stubs/visor "$RAIZ/visor/visor"
 }
 
@@ -105,6 +109,17 @@ EOF
     echo '</values>'
   } > "$sec/values.xml"
   mkdir -p "$RAIZ/Docs/$EMPRESA/firmados" "$RAIZ/Docs/$EMPRESA/autorizados" "$RAIZ/Docs/$EMPRESA/pdfs"
+  # A self-signed test certificate in the company's firma folder (and the default one), in the PKCS#12
+  # encryption that Mono reads.
+  local firma="$RAIZ/firma/${EMPRESA}D" tmp
+  tmp=$(mktemp -d)
+  mkdir -p "$firma"
+  openssl req -x509 -newkey rsa:2048 -nodes -keyout "$tmp/clave.pem" -out "$tmp/certificado.pem" -days 730 \
+    -subj "/CN=COMERCIAL EJEMPLO S.A./serialNumber=1790011223001" 2>/dev/null
+  openssl pkcs12 -export -legacy -inkey "$tmp/clave.pem" -in "$tmp/certificado.pem" -out "$firma/certificado.p12" -passout "pass:$FIRMA_CLAVE"
+  printf '%s' "$FIRMA_CLAVE" > "$firma/clave.txt"
+  cp "$firma/certificado.p12" "$firma/clave.txt" "$RAIZ/firma/"
+  rm -rf "$tmp"
 }
 
 accion=${1:-}

@@ -240,6 +240,7 @@ Partial Public Class frm_facturacion_electronica
                 End If
                 If UCase(Trim(Tipo)) = "GUIA" Then
                     FrmGeneraXML.generarxmlguiaremision(No_documento, "NO")
+                    cambiar_estado_registro("Xml_generado", "SI", Clave)
                 End If
                 If UCase(Trim(Tipo)) = "LCOMPRA" Then
                     FrmGeneraXML.generaxmllcompra(No_documento, "NO")
@@ -324,12 +325,12 @@ Partial Public Class frm_facturacion_electronica
                 If G_Directorio_empresa = "" Then
                     ' Shell returns at once because Wait is False. Every unsigned row therefore
                     ' starts the signer again on each tick until step 2.1 finds its FIR- file. The
-                    ' first argument joins G_Nombre_sistema_evronor, "D" and G_Directorio_empresa
+                    ' first argument joins G_Nombre_sistema_infaco, "D" and G_Directorio_empresa
                     ' with no separator: "ABC" and "01" give "ABCD01", and an empty directory
                     ' gives "ABCD".
-                    Call Shell("C:\ZalvoTix-E\firmarnuevo.exe " & G_Nombre_sistema_evronor & "D " & Clave, AppWinStyle.NormalFocus, False)
+                    Call Shell("C:\ZalvoTix-E\firmarnuevo.exe " & G_Nombre_sistema_infaco & "D " & Clave, AppWinStyle.NormalFocus, False)
                 Else
-                    Call Shell("C:\ZalvoTix-E\firmarnuevo.exe " & G_Nombre_sistema_evronor & "D" & G_Directorio_empresa & " " & Clave, AppWinStyle.NormalFocus, False)
+                    Call Shell("C:\ZalvoTix-E\firmarnuevo.exe " & G_Nombre_sistema_infaco & "D" & G_Directorio_empresa & " " & Clave, AppWinStyle.NormalFocus, False)
                 End If
 
                 cambiar_estado_registro("Ultima_accion", "Firmando XML", Clave)
@@ -680,6 +681,26 @@ Partial Public Class frm_facturacion_electronica
         If chk_actualizar_cada_revision.Checked = True Then
             presentar_listado_documentos()
         End If
+    End Sub
+
+    Private Sub Timer_iniciar_programa_Tick(sender As Object, e As EventArgs) Handles Timer_iniciar_programa.Tick
+        ' Execution mode: 20 seconds after start, for the SQL service to come up, the company of the
+        ' command line is loaded and the review starts.
+        Timer_iniciar_programa.Enabled = False
+        lbl_esperando_carga.Visible = False
+        lbl_empresa_seleccionada.Text = Trim(linea_comando)
+        cargar_configuracion_empresa()
+        tabc_principal.Visible = True
+        lbl_modo_sistema.Text = "Modo: Ejecución"
+        Timer_revisar.Interval = Val(G_Segundos_de_espera) * 1000
+        Timer_revisar.Enabled = True
+        Timer_conteo.Enabled = True
+        presentar_listado_documentos()
+    End Sub
+
+    Private Sub Timer_conteo_Tick(sender As Object, e As EventArgs) Handles Timer_conteo.Tick
+        ' Seconds since the last review; Timer_revisar puts it back to 0.
+        lbl_conteo.Text = Val(lbl_conteo.Text) + 1
     End Sub
 
     ''' <summary>

@@ -65,9 +65,25 @@ UNA(int, statfs, (const char *p, struct statfs *s), (ruta(p, b), s))
 UNA(int, statvfs, (const char *p, struct statvfs *s), (ruta(p, b), s))
 UNA(int, utime, (const char *p, const struct utimbuf *t), (ruta(p, b), t))
 UNA(int, utimes, (const char *p, const struct timeval t[2]), (ruta(p, b), t))
-UNA(int, execv, (const char *p, char *const v[]), (ruta(p, b), v))
-UNA(int, execve, (const char *p, char *const v[], char *const e[]), (ruta(p, b), v, e))
-UNA(int, execvp, (const char *p, char *const v[]), (ruta(p, b), v))
+/* Mono starts a managed program as "mono C:\ZalvoTix-E\x.exe ...": the program's path is given in
+   this tree's form, so that the new process looks for the program's libraries beside it. */
+static char *const *argumentos(const char *p, char *const v[], char *b, char **copia) {
+    const char *nombre = strrchr(p, '/');
+    if (strncmp(nombre ? nombre + 1 : p, "mono", 4) != 0) return v;
+    int i = 0;
+    for (; v[i] && i < 255; i++) copia[i] = v[i];
+    copia[i] = 0;
+    for (i = 1; copia[i]; i++) {
+        size_t n = strlen(copia[i]);
+        if (n > 4 && strcmp(copia[i] + n - 4, ".exe") == 0) { copia[i] = (char *)ruta(copia[i], b); break; }
+    }
+    return copia;
+}
+#define EJECUTA(nombre, firma, llamada) \
+    int nombre firma { char b[PATH_MAX], ba[PATH_MAX]; char *copia[256]; SIGUIENTE(int, #nombre); return real llamada; }
+EJECUTA(execv, (const char *p, char *const v[]), (ruta(p, b), argumentos(p, v, ba, copia)))
+EJECUTA(execve, (const char *p, char *const v[], char *const e[]), (ruta(p, b), argumentos(p, v, ba, copia), e))
+EJECUTA(execvp, (const char *p, char *const v[]), (ruta(p, b), argumentos(p, v, ba, copia)))
 
 int rename(const char *o, const char *n) { char b1[PATH_MAX], b2[PATH_MAX]; SIGUIENTE(int, "rename"); return real(ruta(o, b1), ruta(n, b2)); }
 int link(const char *o, const char *n) { char b1[PATH_MAX], b2[PATH_MAX]; SIGUIENTE(int, "link"); return real(ruta(o, b1), ruta(n, b2)); }
