@@ -25,7 +25,7 @@ export LANG=es_EC.UTF-8 MONO_IOMAP=all MONO_WINFORMS_XIM_STYLE=disabled DOTNET_C
 
 instalar_paquetes() {
   local faltan=()
-  for p in gcc mono-complete mariadb-server unixodbc odbc-mariadb xvfb xdotool imagemagick poppler-utils \
+  for p in gcc mono-complete mariadb-server unixodbc odbc-mariadb xvfb xdotool xclip imagemagick poppler-utils \
            cups printer-driver-cups-pdf python3-aiosmtpd python3-pyftpdlib openssl; do
     dpkg -s "$p" >/dev/null 2>&1 || faltan+=("$p")
   done
@@ -68,7 +68,7 @@ iniciar_servicios() {
     mariadb "$BASE" < 001_FacturacionE/db/datos_ejemplo.sql
   fi
   # Local mail and FTP servers.
-  mkdir -p "$SERVICIOS/correo" "$SERVICIOS/ftp/misfacturas" "$SERVICIOS/ftp/respaldos"
+  mkdir -p "$SERVICIOS"/correo/{tmp,new,cur} "$SERVICIOS/ftp/misfacturas" "$SERVICIOS/ftp/respaldos"   # correo is a Maildir
   pgrep -f "aiosmtpd.*$SMTP_PUERTO" >/dev/null || (cd "$SERVICIOS" && setsid /usr/bin/python3 -m aiosmtpd -n -l "$SMTP:$SMTP_PUERTO" -c aiosmtpd.handlers.Mailbox "$SERVICIOS/correo" </dev/null >/dev/null 2>&1 &)
   pgrep -f "pyftpdlib.*${FTP#*:}" >/dev/null || (setsid /usr/bin/python3 -m pyftpdlib -i "${FTP%:*}" -p "${FTP#*:}" -w -d "$SERVICIOS/ftp" -u "$FTP_USUARIO" -P "$FTP_CLAVE" </dev/null >/dev/null 2>&1 &)
   sleep 1

@@ -88,6 +88,9 @@ Public Class frm_envia_email_ftp
                 Dim archivo_pdf, archivo_xml As System.Net.Mail.Attachment
                 archivo_pdf = New Net.Mail.Attachment(dir_pdf & "\" & clave_acc.Trim() & ".pdf")
                 archivo_xml = New Net.Mail.Attachment(dir_xml & "\" & clave_acc.Trim() & ".xml")
+                ' Mono names an attachment after its whole path when the path holds backslashes.
+                archivo_pdf.Name = clave_acc.Trim() & ".pdf" : archivo_pdf.ContentDisposition.FileName = archivo_pdf.Name
+                archivo_xml.Name = clave_acc.Trim() & ".xml" : archivo_xml.ContentDisposition.FileName = archivo_xml.Name
 
                 Dim mainmsg As String = ""
                 mainmsg = GetSetting("Facturacion-E", UCase(Trim(empresa)), "Texto_para_email", "Saludos adjuntamos a este mail su comprobante en formato PDF y XML, adicionalmente le recordamos que la impresión del archivo PDF no posee validez tributaria y no es necesario que lo imprima.")
@@ -166,8 +169,9 @@ Public Class frm_envia_email_ftp
 
             If METODO.Trim = "A" Then
                 Try
-                    My.Computer.Network.UploadFile(DIRPDF + "\" + CLAVEACCESO.Trim() + ".pdf", "ftp://" + FTP + "/misfacturas/" + CLAVEACCESO.Trim() + ".pdf", USUARIO, CLAVE, True, 500)
-                    My.Computer.Network.UploadFile(DIRXML + "\" + CLAVEACCESO.Trim() + ".xml", "ftp://" + FTP + "/misfacturas/" + CLAVEACCESO.Trim() + ".xml", USUARIO, CLAVE, True, 500)
+                    ' No progress window (showUI False): Mono's VB run-time fails to build it and so uploads nothing.
+                    My.Computer.Network.UploadFile(DIRPDF + "\" + CLAVEACCESO.Trim() + ".pdf", "ftp://" + FTP + "/misfacturas/" + CLAVEACCESO.Trim() + ".pdf", USUARIO, CLAVE, False, 500)
+                    My.Computer.Network.UploadFile(DIRXML + "\" + CLAVEACCESO.Trim() + ".xml", "ftp://" + FTP + "/misfacturas/" + CLAVEACCESO.Trim() + ".xml", USUARIO, CLAVE, False, 500)
                     Timer_finaliza_programa.Enabled = True
 
                 Catch ex As Exception
