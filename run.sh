@@ -21,7 +21,7 @@ FIRMA_CLAVE=Firma.123
 RAIZ=/C:/ZalvoTix-E
 RUTAS=/usr/local/lib/rutas_windows.so   # outside the tree: LD_PRELOAD takes no ":" in a path
 SERVICIOS=/var/tmp/facturacion-e   # mail received, FTP root, printed tickets
-export LANG=es_EC.UTF-8 MONO_IOMAP=all MONO_WINFORMS_XIM_STYLE=disabled DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
+export LANG=es_MX.UTF-8 MONO_IOMAP=all MONO_WINFORMS_XIM_STYLE=disabled DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
 
 instalar_paquetes() {
   local faltan=()
@@ -71,6 +71,11 @@ iniciar_servicios() {
   mkdir -p "$SERVICIOS"/correo/{tmp,new,cur} "$SERVICIOS/ftp/misfacturas" "$SERVICIOS/ftp/respaldos"   # correo is a Maildir
   pgrep -f "aiosmtpd.*$SMTP_PUERTO" >/dev/null || (cd "$SERVICIOS" && setsid /usr/bin/python3 -m aiosmtpd -n -l "$SMTP:$SMTP_PUERTO" -c aiosmtpd.handlers.Mailbox "$SERVICIOS/correo" </dev/null >/dev/null 2>&1 &)
   pgrep -f "pyftpdlib.*${FTP#*:}" >/dev/null || (setsid /usr/bin/python3 -m pyftpdlib -i "${FTP%:*}" -p "${FTP#*:}" -w -d "$SERVICIOS/ftp" -u "$FTP_USUARIO" -P "$FTP_CLAVE" </dev/null >/dev/null 2>&1 &)
+  # The ticket printer: a CUPS queue that prints to a PDF file in $SERVICIOS/tickets.
+  mkdir -p "$SERVICIOS/tickets" && chmod 1777 "$SERVICIOS/tickets"
+  sed -i -e "s#^Out .*#Out $SERVICIOS/tickets#" -e 's/^#\?Label .*/Label 2/' /etc/cups/cups-pdf.conf
+  pgrep -x cupsd >/dev/null || cupsd
+  lpstat -p Ticketera >/dev/null 2>&1 || lpadmin -p Ticketera -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_noopt.ppd 2>/dev/null
   sleep 1
 }
 
@@ -102,6 +107,8 @@ Puerto_email=$SMTP_PUERTO
 Host_email=$SMTP
 Clave_email=Correo.123
 Acrobat_reader_ubicacion=C:\ZalvoTix-E\visor\visor
+Impresora_ticketera=Ticketera
+Copias_ticketera=1
 Texto_para_email=Gracias por su compra.
 SSL_envio_email=NO
 Advertir=False

@@ -409,6 +409,17 @@ Preparar_listado_documentos:
         End If
     End Sub
 
+    Private Sub btn_actualizar_impresoras_Click(sender As Object, e As EventArgs) Handles btn_actualizar_impresoras.Click
+        cmb_listado_impresoras.Items.Clear()
+        Try
+            For Each impresora As String In PrinterSettings.InstalledPrinters
+                cmb_listado_impresoras.Items.Add(impresora)
+            Next
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
     Private Sub btn_buscar_acrobar_reader_Click(sender As Object, e As EventArgs) Handles btn_buscar_acrobar_reader.Click
         dlg_archivo.Filter = "Ejecutable Acrobat Reader(*.exe)|*.exe"
         dlg_archivo.FileName = ""

@@ -55,9 +55,9 @@ Public Class PdfTests
         Assert.Contains("FACTURA N.001-001-000000001", texto)
         Assert.Contains("JUAN PEREZ", texto)
         Assert.Contains("7861234500011", texto)
-        Assert.Matches("CUADERNO UNIVERSITARIO 100 HOJAS \(UNIDAD\)\s+5,250\s+1,00\s+20,00", texto)
-        Assert.Matches("PROPINA\s+2,00", texto)
-        Assert.Matches("VALOR TOTAL\s+37,00", texto)
+        Assert.Matches("CUADERNO UNIVERSITARIO 100 HOJAS \(UNIDAD\)\s+5.250\s+1.00\s+20.00", texto)
+        Assert.Matches("PROPINA\s+2.00", texto)
+        Assert.Matches("VALOR TOTAL\s+37.00", texto)
         Assert.Contains("Debo y pagare a la orden", texto)
         Assert.Contains("CARLOS RUIZ", texto)
         Assert.True(File.Exists(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/foto_FA.jpg"))
@@ -69,17 +69,17 @@ Public Class PdfTests
         Dim texto As String = Generar("0112202604179001122300110010010000000011234567817", "001-001-000000001", "NC")
         Assert.Contains("NOTA DE CREDITO N.001-001-000000001", texto)
         Assert.Contains("COMPROBANTE QUE SE MODIFICA: FACTURA 001-001-000000001", texto)
-        Assert.Matches("VALOR TOTAL\s+5,75", texto)
+        Assert.Matches("VALOR TOTAL\s+5.75", texto)
     End Sub
 
     <Fact>
     Public Sub Retenciones_de_las_tres_tablas()
         Dim compra As String = Generar("0112202607179001122300110010010000000011234567816", "001-001-000000001", "RE")
         Assert.Contains("SUMINISTROS ANDINOS S.A.", compra)
-        Assert.Matches("TOTAL RETENIDO\s+12,50", compra)
+        Assert.Matches("TOTAL RETENIDO\s+12.50", compra)
         Dim liquidacion As String = Generar("0112202607179001122300110010010000000021234567811", "001-001-000000002", "RE1")
         Assert.Contains("COMPROBANTE: LIQUIDACION DE COMPRA 001-001-000000001", liquidacion)
-        Assert.Matches("TOTAL RETENIDO\s+5,00", liquidacion)
+        Assert.Matches("TOTAL RETENIDO\s+5.00", liquidacion)
         Dim nota_venta As String = Generar("0112202607179001122300110010010000000031234567817", "001-001-000000003", "RE2")
         Assert.Contains("COMPROBANTE: NOTA DE VENTA 001-001-000000321", nota_venta)
     End Sub
@@ -96,8 +96,8 @@ Public Class PdfTests
     Public Sub Liquidacion_de_compra_suma_sin_iva()
         Dim texto As String = Generar("0112202603179001122300110010010000000011234567810", "001-001-000000001", "LC")
         Assert.Contains("LIQUIDACION DE COMPRA N.001-001-000000001", texto)
-        Assert.Matches("SUBTOTAL 0%\s+50,00", texto)
-        Assert.Matches("VALOR TOTAL\s+50,00", texto)
+        Assert.Matches("SUBTOTAL 0%\s+50.00", texto)
+        Assert.Matches("VALOR TOTAL\s+50.00", texto)
     End Sub
 
     <Fact>
