@@ -54,4 +54,14 @@ Module Funciones_generales
         ' leading space.
         Return Str(n2)
     End Function
+    ''' <summary>
+    ''' Check digit of an access key from its first 48 digits (SRI rule): moduloonce, with 11 as 0
+    ''' and 10 as 1.
+    ''' </summary>
+    Function digito_verificador(clave48 As String) As String
+        Dim digito As Integer = Val(Trim(moduloonce(clave48)))
+        If digito = 11 Then digito = 0
+        If digito = 10 Then digito = 1
+        Return CStr(digito)
+    End Function
 End Module

@@ -83,6 +83,9 @@ Public Class Dialogos
     Public ReadOnly Mensajes As New List(Of String)
     Public ReadOnly Entradas As New Queue(Of String)
     Public Respuesta As DialogResult = DialogResult.OK
+    ''' <summary>The file or folder dialog being answered: a file dialog gets Archivo typed in, a folder dialog keeps its SelectedPath.</summary>
+    Public Dialogo As CommonDialog
+    Public Archivo As String = ""
 
     Public Sub New()
         Reloj.Start()
@@ -93,6 +96,11 @@ Public Class Dialogos
             If f.GetType().Name = "MessageBoxForm" Then
                 Mensajes.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
                 f.DialogResult = Respuesta
+            ElseIf f.GetType().Name = "DialogForm" AndAlso TypeOf Dialogo Is FileDialog Then
+                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialogo), ComboBox).Text = Archivo
+                GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Dialogo, {Nothing, EventArgs.Empty})
+            ElseIf f.GetType().Name = "DialogForm" Then
+                f.DialogResult = DialogResult.OK
             ElseIf f.Controls.OfType(Of TextBox).Count = 1 AndAlso f.Controls.OfType(Of Button).Any(Function(b) b.Text = "Cancel") Then
                 f.Controls.OfType(Of TextBox).First().Text = If(Entradas.Count > 0, Entradas.Dequeue(), "")
                 f.DialogResult = DialogResult.OK
