@@ -51,6 +51,7 @@ instalar_programas() {
   chmod +x "$RAIZ"/*.exe "$RAIZ"/FE/*.exe   # Mono starts only an executable file
   install -m 755 stubs/firmarnuevo.jar "$RAIZ/firmarnuevo.jar"
   install -m 755 stubs/visor "$RAIZ/visor/visor"
+  mkdir -p /z:   # FrmPdfCeldas writes its PDFs to z:\
 }
 
 iniciar_servicios() {

@@ -371,4 +371,185 @@ Partial Public Class frm_facturacion_electronica
         End If
 
     End Sub
+
+    Private Sub btn_generar_digito_verificador_Click(sender As Object, e As EventArgs) Handles btn_generar_digito_verificador.Click
+        Dim base As String = Trim(txt_clave_sin_digito_verificador.Text)
+        If Len(base) <> 48 OrElse Not base.All(AddressOf Char.IsDigit) Then
+            MsgBox("La clave sin digito verificador debe tener 48 digitos, tiene " & Len(base) & "...", vbInformation)
+            Exit Sub
+        End If
+        txt_digito_verificador.Text = digito_verificador(base)
+        txt_clave_con_digito_verificador.Text = base & txt_digito_verificador.Text
+    End Sub
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' Every text value of every table, checked for control characters; each hit gives table, field and the row's first field.
+        Dim hallados As New List(Of String)
+        Dim cnxn As New ADODB.Connection
+        cnxn.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+        cnxn.Open(Cadena_Conexion_SQL)
+        Dim tablas As ADODB.Recordset = cnxn.OpenSchema(ADODB.SchemaEnum.adSchemaTables)
+        Do While Not tablas.EOF
+            Dim tabla As String = tablas.Fields("TABLE_NAME").Value
+            Dim rs As New ADODB.Recordset
+            rs.Open("select * from [" & tabla.Replace("]", "]]") & "]", cnxn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+            Do While Not rs.EOF
+                For campo As Integer = 0 To rs.Fields.Count - 1
+                    If TypeOf rs.Fields(campo).Value Is String AndAlso verifica_caracteres_de_control(rs.Fields(campo).Value) Then
+                        hallados.Add("Tabla: " & tabla & " Campo: " & rs.Fields(campo).Name & " Registro: " & Convert.ToString(rs.Fields(0).Value))
+                    End If
+                Next
+                rs.MoveNext()
+            Loop
+            rs.Close()
+            tablas.MoveNext()
+        Loop
+        cnxn.Close()
+        MsgBox(If(hallados.Count = 0, "No se encontraron caracteres de control en la base de datos...", "Caracteres de control encontrados:" & vbCrLf & String.Join(vbCrLf, hallados)), vbInformation)
+    End Sub
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        dlg_archivo.Filter = "Todos los archivos (*.*)|*.*"
+        dlg_archivo.FileName = ""
+        dlg_archivo.ShowDialog()
+        If dlg_archivo.FileName = "" Then Exit Sub
+        Dim hallados As New List(Of String)
+        Dim lineas As String() = File.ReadAllLines(dlg_archivo.FileName)
+        For numero As Integer = 1 To lineas.Length
+            If verifica_caracteres_de_control(lineas(numero - 1)) Then hallados.Add("Linea " & numero & ": " & lineas(numero - 1))
+        Next
+        MsgBox(If(hallados.Count = 0, "No se encontraron caracteres de control en " & dlg_archivo.FileName, "Caracteres de control encontrados:" & vbCrLf & String.Join(vbCrLf, hallados)), vbInformation)
+    End Sub
+
+    ''' <summary>Writes a table as tab-separated text to C:\ZalvoTix-E\respaldos\tabla-empresa-yyyyMMdd.txt.</summary>
+    Sub respaldar_tabla(tabla As String)
+        Dim cnxn As New ADODB.Connection
+        cnxn.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+        cnxn.Open(Cadena_Conexion_SQL)
+        Dim rs As New ADODB.Recordset
+        rs.Open("select * from " & tabla, cnxn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Dim lineas As New List(Of String)
+        Dim campos As New List(Of String)
+        For campo As Integer = 0 To rs.Fields.Count - 1
+            campos.Add(rs.Fields(campo).Name)
+        Next
+        lineas.Add(String.Join(vbTab, campos))
+        Do While Not rs.EOF
+            campos.Clear()
+            For campo As Integer = 0 To rs.Fields.Count - 1
+                campos.Add(Convert.ToString(rs.Fields(campo).Value))
+            Next
+            lineas.Add(String.Join(vbTab, campos))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        cnxn.Close()
+        My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\respaldos")
+        File.WriteAllLines("C:\ZalvoTix-E\respaldos\" & tabla & "-" & lbl_empresa_seleccionada.Text & "-" & Format(Now, "yyyyMMdd") & ".txt", lineas)
+    End Sub
+
+    Private Sub btn_resp_cli_Click(sender As Object, e As EventArgs) Handles btn_resp_cli.Click
+        respaldar_tabla("clientes")
+        MsgBox("Respaldo de clientes en C:\ZalvoTix-E\respaldos", vbInformation)
+    End Sub
+
+    Private Sub btn_resp_prov_Click(sender As Object, e As EventArgs) Handles btn_resp_prov.Click
+        respaldar_tabla("proveedores")
+        MsgBox("Respaldo de proveedores en C:\ZalvoTix-E\respaldos", vbInformation)
+    End Sub
+
+    ''' <summary>
+    ''' Runs paso (connection, table, database of txt_base_de_datos_destino, both in brackets) for every
+    ''' table of the current database; the tables that pass go to lst_tablas and the rest, with the
+    ''' error, to lst_no_pasadas.
+    ''' </summary>
+    Private Sub exportar_tablas(paso As Action(Of ADODB.Connection, String, String), Optional crear_base As Boolean = False)
+        lst_tablas.Items.Clear()
+        lst_no_pasadas.Items.Clear()
+        Dim destino As String = "[" & Trim(txt_base_de_datos_destino.Text).Replace("]", "]]") & "]"
+        Dim cnxn As New ADODB.Connection
+        cnxn.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+        cnxn.Open(Cadena_Conexion_SQL)
+        If crear_base Then
+            Try
+                cnxn.Execute("create database " & destino)
+            Catch ex As Exception
+            End Try
+        End If
+        Dim tablas As ADODB.Recordset = cnxn.OpenSchema(ADODB.SchemaEnum.adSchemaTables)
+        Do While Not tablas.EOF
+            Dim tabla As String = tablas.Fields("TABLE_NAME").Value
+            Try
+                paso(cnxn, "[" & tabla.Replace("]", "]]") & "]", destino)
+                lst_tablas.Items.Add(tabla)
+            Catch ex As Exception
+                lst_no_pasadas.Items.Add(tabla & ": " & ex.Message)
+            End Try
+            tablas.MoveNext()
+        Loop
+        cnxn.Close()
+    End Sub
+
+    Private Sub btn_exporta_bd_local_a_bd_externa_Click(sender As Object, e As EventArgs) Handles btn_exporta_bd_local_a_bd_externa.Click
+        exportar_tablas(Sub(cnxn, tabla, destino) cnxn.Execute("select * into " & destino & ".dbo." & tabla & " from " & tabla), True)
+    End Sub
+
+    Private Sub btn_exporta_BD_a_externa_conestructura_previa_Click(sender As Object, e As EventArgs) Handles btn_exporta_BD_a_externa_conestructura_previa.Click
+        exportar_tablas(Sub(cnxn, tabla, destino) cnxn.Execute("insert into " & destino & ".dbo." & tabla & " select * from " & tabla))
+    End Sub
+
+    Private Sub btn_comparar_bd_local_exportar_Click(sender As Object, e As EventArgs) Handles btn_comparar_bd_local_exportar.Click
+        exportar_tablas(Sub(cnxn, tabla, destino)
+                            Dim local As Object = cnxn.Execute("select count(*) as filas from " & tabla).Fields("filas").Value
+                            Dim externa As Object = cnxn.Execute("select count(*) as filas from " & destino & ".dbo." & tabla).Fields("filas").Value
+                            If CLng(local) <> CLng(externa) Then Throw New Exception("filas local " & local & ", externa " & externa)
+                        End Sub)
+    End Sub
+
+    Private Sub btn_colocar_en_si_enviados_email_Click(sender As Object, e As EventArgs) Handles btn_colocar_en_si_enviados_email.Click
+        colocar_en_si_enviados_email()
+        MsgBox("Se marcaron como enviados por email todos los documentos autorizados...", vbInformation)
+        presentar_listado_documentos()
+    End Sub
+
+    Private Sub btn_colocar_en_si_subidos_ftp_Click(sender As Object, e As EventArgs) Handles btn_colocar_en_si_subidos_ftp.Click
+        colocar_en_si_subidos_ftp()
+        MsgBox("Se marcaron como subidos por FTP todos los documentos autorizados...", vbInformation)
+        presentar_listado_documentos()
+    End Sub
+
+    Private Sub btn_celdas_Click(sender As Object, e As EventArgs) Handles btn_celdas.Click
+        FrmPdfCeldas.Show()
+    End Sub
+
+    Private Sub lbl_version_Click(sender As Object, e As EventArgs) Handles lbl_version.Click
+        WB_version_internet.Navigate("http://www.vendor.example/version/facturacion-e.txt")
+    End Sub
+
+    Private Sub WB_version_internet_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WB_version_internet.DocumentCompleted
+        ' First line: the latest version; the others: its modifications.
+        Dim lineas As String() = Split(If(WB_version_internet.DocumentText, "").Replace(vbCr, ""), vbLf)
+        Dim ultima As String = Trim(lineas(0))
+        ListBox1.Items.Clear()
+        For Each linea As String In lineas.Skip(1)
+            If Trim(linea) <> "" Then ListBox1.Items.Add(linea)
+        Next
+        If Val(ultima) > Val(lbl_version_actual.Text) Then
+            MsgBox("Existe una version nueva de Facturacion-E: " & ultima & " (actual " & lbl_version_actual.Text & "), revise las modificaciones...", vbInformation)
+        End If
+    End Sub
+
+    Private Sub Timer_respaldo_dia_semana_Tick(sender As Object, e As EventArgs) Handles Timer_respaldo_dia_semana.Tick
+        ' Weekly: when the last backup of the company is 7 or more days old, the cloud backup runs again.
+        If lbl_empresa_seleccionada.Text = "s/d" Then Exit Sub
+        Dim ultimo As String = GetSetting("Facturacion-E", lbl_empresa_seleccionada.Text, "Fecha_ultimo_respaldo", "")
+        If ultimo <> "" AndAlso DateDiff(DateInterval.Day, Date.ParseExact(ultimo, "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture), Date.Today) < 7 Then Exit Sub
+        Try
+            respaldar_nube()
+            SaveSetting("Facturacion-E", lbl_empresa_seleccionada.Text, "Fecha_ultimo_respaldo", Format(Date.Today, "yyyy-MM-dd"))
+        Catch ex As Exception
+            My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
+            My.Computer.FileSystem.WriteAllText("C:\ZalvoTix-E\log\log-Facturacion-E-" & Now.Year & "-" & Now.Month & "-" & Now.Day & "-" & Now.ToString("hh.mm.ss") & ".txt", "Respaldo semanal en la nube desde Facturacion-E.exe" & vbCrLf & ex.Message & vbCrLf & ex.StackTrace, True)
+        End Try
+    End Sub
 End Class

@@ -246,4 +246,236 @@ Partial Public Class frm_facturacion_electronica
             MsgBox("No se pudo leer la fecha de expiracion de la firma en " & lbl_directorio_firma_path.Text & " Mensaje: " & ex.Message)
         End Try
     End Sub
+
+    Private Declare Function SQLAllocHandle Lib "odbc32.dll" (ByVal HandleType As Short, ByVal InputHandle As IntPtr, ByRef OutputHandle As IntPtr) As Short
+    Private Declare Function SQLSetEnvAttr Lib "odbc32.dll" (ByVal EnvironmentHandle As IntPtr, ByVal Attribute As Integer, ByVal Value As IntPtr, ByVal StringLength As Integer) As Short
+    Private Declare Ansi Function SQLDataSources Lib "odbc32.dll" (ByVal EnvironmentHandle As IntPtr, ByVal Direction As Short, ByVal ServerName As System.Text.StringBuilder, ByVal BufferLength1 As Short, ByRef NameLength1Ptr As Short, ByVal Description As System.Text.StringBuilder, ByVal BufferLength2 As Short, ByRef NameLength2Ptr As Short) As Short
+    Private Declare Function SQLFreeHandle Lib "odbc32.dll" (ByVal HandleType As Short, ByVal Handle As IntPtr) As Short
+
+    Private Sub btn_busca_odbcs_Click(sender As Object, e As EventArgs) Handles btn_busca_odbcs.Click
+        ' The ODBC data sources of the machine: SQL_HANDLE_ENV 1, ODBC 3, SQL_FETCH_FIRST 2 and then SQL_FETCH_NEXT 1 until it gives no more.
+        Dim entorno As IntPtr
+        SQLAllocHandle(1, IntPtr.Zero, entorno)
+        SQLSetEnvAttr(entorno, 200, New IntPtr(3), 0)
+        Dim nombre As New System.Text.StringBuilder(256), descripcion As New System.Text.StringBuilder(256)
+        Dim largo_nombre, largo_descripcion As Short
+        cmb_nombre_odbc_empresa.Items.Clear()
+        Dim direccion As Short = 2
+        Do While SQLDataSources(entorno, direccion, nombre, 256, largo_nombre, descripcion, 256, largo_descripcion) = 0
+            cmb_nombre_odbc_empresa.Items.Add(nombre.ToString())
+            direccion = 1
+        Loop
+        SQLFreeHandle(1, entorno)
+        If cmb_nombre_odbc_empresa.Items.Count = 0 Then MsgBox("No se encontraron origenes de datos ODBC en esta maquina...", vbInformation)
+    End Sub
+
+    Private Sub btn_access_Click(sender As Object, e As EventArgs) Handles btn_access.Click
+        Try
+            Dim prueba As New ADODB.Connection
+            prueba.Open("Provider=MSDataShape;DSN=" & cmb_nombre_odbc_empresa.Text & txt_directorio.Text & ";uid=sa;pwd=" & txt_clave_odbc.Text)
+            prueba.Close()
+            MsgBox("Acceso correcto a la base de datos " & cmb_nombre_odbc_empresa.Text & txt_directorio.Text, vbInformation)
+        Catch ex As Exception
+            MsgBox("No se pudo acceder a la base de datos " & cmb_nombre_odbc_empresa.Text & txt_directorio.Text & " Mensaje: " & ex.Message, vbCritical)
+        End Try
+    End Sub
+
+    Private Sub btn_configura_firma_clave_Click(sender As Object, e As EventArgs) Handles btn_configura_firma_clave.Click
+        dlg_archivo.Filter = "Firma electronica (*.p12)|*.p12"
+        dlg_archivo.FileName = ""
+        dlg_archivo.ShowDialog()
+        If dlg_archivo.FileName = "" Then Exit Sub
+        Dim clave_firma As String = InputBox("Ingrese la clave de la firma " & dlg_archivo.FileName, "Clave de la firma...")
+        If clave_firma = "" Then Exit Sub
+        My.Computer.FileSystem.CreateDirectory(lbl_directorio_firma_path.Text)
+        File.Copy(dlg_archivo.FileName, lbl_directorio_firma_path.Text & "\certificado.p12", True)
+        File.WriteAllText(lbl_directorio_firma_path.Text & "\clave.txt", clave_firma)
+        revisar_fecha_expiracion_firma()
+    End Sub
+
+    Private Sub btn_revisar_fecha_firma_Click(sender As Object, e As EventArgs) Handles btn_revisar_fecha_firma.Click
+        revisar_fecha_expiracion_firma()
+    End Sub
+
+    Private Sub btn_cargar_configuracion_de_archivo_Click(sender As Object, e As EventArgs) Handles btn_cargar_configuracion_de_archivo.Click
+        dlg_configuraciones.Filter = "Configuracion (*.conf)|*.conf"
+        dlg_configuraciones.InitialDirectory = "C:\ZalvoTix-E\configuraciones"
+        dlg_configuraciones.FileName = ""
+        dlg_configuraciones.ShowDialog()
+        If dlg_configuraciones.FileName = "" Then Exit Sub
+        ' Each Name=value line goes back to the field it was written from by btn_guardar_parametros_Click.
+        Dim campos As New Dictionary(Of String, Control) From {
+            {"G_Nombre_odbc", cmb_nombre_odbc_empresa}, {"G_Clave_odbc", txt_clave_odbc}, {"G_Nombre_sistema_infaco", txt_nombre_sistema_relacionado},
+            {"G_Directorio_empresa", txt_directorio}, {"G_Estatus_facturacion", cmb_facturacion_estatus}, {"G_Segundos_de_espera", txt_segundos_de_espera},
+            {"G_Obligado_contabilidad", cmb_obligado_contabilidad}, {"G_Tipo_empresa", cmb_tipo_empresa}, {"G_texto_agente_retencion", txt_texto_agente_retencion},
+            {"G_Carpeta_firma", txt_directorio_firma}, {"G_Fecha_expiracion_firma", txt_fecha_expiracion_firma}, {"G_Ftp_dominio", txt_ftp_dominio},
+            {"G_Usuario_ftp_dominio", txt_usuario_ftp_dominio}, {"G_Clave_ftp_dominio", txt_clave_ftp_dominio}, {"G_Web_descarga", txt_web_descarga},
+            {"G_Metodo_FTP", cmb_metodo_ftp}, {"G_Email_empresa", txt_email}, {"G_Puerto_email", txt_puerto_email}, {"G_Host_email", txt_host_email},
+            {"G_Clave_email", txt_clave_email}, {"G_emails_reenvio_invisibles", txt_emails_reenvio_invisibles}, {"G_Directorio_firmadas", txt_directorio_firmadas},
+            {"G_Directorio_autorizadas", txt_directorio_autorizadas}, {"G_Directorio_pdfs", txt_directorio_pdfs}, {"G_Acrobat_reader_ubicacion", txt_acrobat_reader_ubicacion},
+            {"G_Logo_texto_ubicacion", lbl_logo_en_texto}, {"G_texto_debo_pagare", txt_texto_debo_pagare}, {"G_texto_email_retenciones", txt_texto_email_envio_retenciones},
+            {"G_margen_izq_ticketera", txt_margen_izq_ticketera}, {"G_fuente_ticketera", cmb_fuente_ticketera}, {"G_tamaño_fuente_ticketera", cmb_tamaño_fuente_ticketera},
+            {"G_lineas_despues_impresion", txt_lineas_despues_impresion}, {"G_caracteres_en_descripcion", txt_caracteres_en_descripcion}}
+        Dim prefijos As New Dictionary(Of String, String) From {{"G_Usuario_ftp_dominio", "Kls_"}, {"G_Clave_ftp_dominio", "g7#_"}, {"G_Clave_email", "5D$_"}}
+        For Each linea As String In File.ReadAllLines(dlg_configuraciones.FileName)
+            Dim igual As Integer = linea.IndexOf("=")
+            If igual < 1 Then Continue For
+            Dim nombre As String = linea.Substring(0, igual)
+            Dim valor As String = linea.Substring(igual + 1)
+            If prefijos.ContainsKey(nombre) AndAlso valor.StartsWith(prefijos(nombre)) Then valor = valor.Substring(prefijos(nombre).Length)
+            If campos.ContainsKey(nombre) Then campos(nombre).Text = valor
+            If nombre = "G_Ambiente" Then opt_pruebas.Checked = (valor = "Pruebas") : opt_produccion.Checked = (valor <> "Pruebas")
+            If nombre = "G_imprimir_descripcion_pdf" Then chk_incluir_descripcion_pdf.Checked = CBool(valor)
+            If nombre = "G_imprimir_solo_texto_tck" Then Chk_imprimir_solo_texto_tck.Checked = CBool(valor)
+        Next
+        MsgBox("Se cargo la configuracion de " & dlg_configuraciones.FileName & ", revise los datos y presione el boton guardar...", vbInformation)
+    End Sub
+
+    Private Sub btn_cargar_ejemplo_Click(sender As Object, e As EventArgs) Handles btn_cargar_ejemplo.Click
+        txt_texto_agente_retencion.Text = "Agente de retención según resolución NAC-DNCRASC20-00000001"
+    End Sub
+
+    Private Sub btn_borrar_ejemplo_Click(sender As Object, e As EventArgs) Handles btn_borrar_ejemplo.Click
+        txt_texto_agente_retencion.Text = ""
+    End Sub
+
+    Private Sub btn_iniciar_con_windows_Click(sender As Object, e As EventArgs) Handles btn_iniciar_con_windows.Click
+        Call Shell("C:\ZalvoTix-E\actualiza_registro.exe " & lbl_empresa_seleccionada.Text.Replace(" ", "_"), AppWinStyle.NormalFocus, True)
+        MsgBox("Facturacion-E iniciara con Windows en modo ejecucion para " & lbl_empresa_seleccionada.Text, vbInformation)
+    End Sub
+
+    Private Sub btn_copiar_cadena_Click(sender As Object, e As EventArgs) Handles btn_copiar_cadena.Click
+        If lst_empresas.SelectedIndex = -1 Then
+            MsgBox("Primero seleccione una Empresa...")
+            Exit Sub
+        End If
+        Clipboard.SetText("""C:\ZalvoTix-E\FE\Facturacion-E.exe"" " & lst_empresas.SelectedItem)
+    End Sub
+
+    ''' <summary>Uploads a file to ftp://Ftp_dominio/carpeta/ with the FTP user of the configuration.</summary>
+    Private Sub subir_ftp(archivo As String, carpeta As String)
+        My.Computer.Network.UploadFile(archivo, "ftp://" & txt_ftp_dominio.Text.Trim & "/" & carpeta & "/" & Path.GetFileName(archivo.Replace("\", "/")), txt_usuario_ftp_dominio.Text.Trim, txt_clave_ftp_dominio.Text.Trim, False, 5000)
+    End Sub
+
+    Private Sub btn_respaldar_nube_Click(sender As Object, e As EventArgs) Handles btn_respaldar_nube.Click
+        Try
+            respaldar_nube()
+            MsgBox("Respaldos subidos a ftp://" & txt_ftp_dominio.Text & "/respaldos/", vbInformation)
+        Catch ex As Exception
+            MsgBox("No se pudo respaldar en la nube: " & ex.Message, vbCritical)
+        End Try
+    End Sub
+
+    ''' <summary>Writes the customers and suppliers backups and uploads the backups and configurations.</summary>
+    Sub respaldar_nube()
+        respaldar_tabla("clientes")
+        respaldar_tabla("proveedores")
+        For Each carpeta As String In {"C:\ZalvoTix-E\respaldos", "C:\ZalvoTix-E\configuraciones"}
+            For Each archivo As String In Directory.GetFiles(carpeta)
+                subir_ftp(archivo, "respaldos")
+            Next
+        Next
+    End Sub
+
+    Private Sub btn_probar_salida_ftp_Click(sender As Object, e As EventArgs) Handles btn_probar_salida_ftp.Click
+        Try
+            File.WriteAllText("C:\ZalvoTix-E\log\prueba-ftp.txt", "Prueba de salida FTP de " & lbl_empresa_seleccionada.Text & " " & Now)
+            subir_ftp("C:\ZalvoTix-E\log\prueba-ftp.txt", "misfacturas")
+            MsgBox("Salida FTP correcta a ftp://" & txt_ftp_dominio.Text & "/misfacturas/", vbInformation)
+        Catch ex As Exception
+            MsgBox("Error en la salida FTP: " & ex.Message, vbCritical)
+        End Try
+    End Sub
+
+    Private Sub btn_activar_web_general_Click(sender As Object, e As EventArgs) Handles btn_activar_web_general.Click
+        txt_web_descarga.Text = "www.vendor.example/clientes"
+        Dim mensaje2 As String = "E_ruc_empresa=" & E_ruc_empresa & "&E_nombre_empresa=" & E_nombre_empresa & "&E_nombre_comercial=" & E_nombre_comercial & " (V" & Me.lbl_version_actual.Text & " " & Me.lbl_realease.Text & ")&E_direccion_empresa=" & E_direccion_empresa & "&E_ciudad_empresa=" & E_ciudad_empresa & "&E_telefono_empresa=" & E_telefono_empresa & "&E_email_empresa=" & E_email_empresa
+        Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & mensaje2)
+    End Sub
+
+    Private Sub btn_presentar_Click(sender As Object, e As EventArgs) Handles btn_presentar.Click
+        Dim cnxn As New ADODB.Connection
+        cnxn.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+        cnxn.Open(Cadena_Conexion_SQL)
+        Dim rs As New ADODB.Recordset
+        rs.Open("select top " & Math.Max(1, Val(txt_registros_a_presentar.Text)) & " Tipo_documento, Numero_documento, Clave_acceso from documentos_electronicos where Xml_autorizado='SI' order by Fecha_registro desc", cnxn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        DGV_listado_para_revisar.Rows.Clear()
+        DGV_listado_para_revisar.ColumnCount = 4
+        DGV_listado_para_revisar.AllowUserToAddRows = False
+        DGV_listado_para_revisar.Columns(0).Name = "Tipo de documento"
+        DGV_listado_para_revisar.Columns(1).Name = "Numero de documento"
+        DGV_listado_para_revisar.Columns(2).Name = "Clave de acceso"
+        DGV_listado_para_revisar.Columns(3).Name = "En la web"
+        Do While Not rs.EOF
+            DGV_listado_para_revisar.Rows.Add(rs.Fields("Tipo_documento").Value, rs.Fields("Numero_documento").Value, Trim(rs.Fields("Clave_acceso").Value), "")
+            rs.MoveNext()
+        Loop
+        lbl_conteo_total.Text = DGV_listado_para_revisar.Rows.Count
+        lbl_conteo_actual.Text = "0"
+        rs.Close()
+        cnxn.Close()
+    End Sub
+
+    ''' <summary>Row of DGV_listado_para_revisar whose PDF WebBrowserRevision is loading.</summary>
+    Private fila_revision As Integer
+
+    Private Sub revisar_en_web(fila As Integer)
+        fila_revision = fila
+        WebBrowserRevision.Navigate("http://" & txt_web_descarga.Text.Trim & "/misfacturas/" & DGV_listado_para_revisar.Rows(fila).Cells(2).Value & ".pdf")
+    End Sub
+
+    Private Sub btn_revisar_todos_Click(sender As Object, e As EventArgs) Handles btn_revisar_todos.Click
+        If DGV_listado_para_revisar.Rows.Count = 0 Then
+            MsgBox("Primero presione Presentar para listar los documentos autorizados...", vbInformation)
+            Exit Sub
+        End If
+        revisar_en_web(0)
+    End Sub
+
+    Private Sub WebBrowserRevision_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WebBrowserRevision.DocumentCompleted
+        ' A missing file comes back as the server's "not found" page instead of the PDF.
+        Dim texto As String = If(WebBrowserRevision.DocumentText, "")
+        Dim encontrado As Boolean = texto.IndexOf("404", StringComparison.Ordinal) < 0 AndAlso texto.IndexOf("Not Found", StringComparison.OrdinalIgnoreCase) < 0
+        DGV_listado_para_revisar.Rows(fila_revision).Cells(3).Value = If(encontrado, "Encontrado", "No encontrado")
+        lbl_conteo_actual.Text = fila_revision + 1
+        If fila_revision + 1 < DGV_listado_para_revisar.Rows.Count Then revisar_en_web(fila_revision + 1)
+    End Sub
+
+    Private Sub btn_prueba_envio_Click(sender As Object, e As EventArgs) Handles btn_prueba_envio.Click
+        Try
+            Dim cliente As New System.Net.Mail.SmtpClient(txt_host_email.Text.Trim, Val(txt_puerto_email.Text))
+            cliente.Credentials = New Net.NetworkCredential(txt_email.Text.Trim, txt_clave_email.Text)
+            cliente.EnableSsl = chk_ssl_envio_email.Checked
+            cliente.Send(txt_email.Text.Trim, txt_email.Text.Trim, "Prueba de envio de Facturacion-E", "Prueba de envio de email de " & lbl_empresa_seleccionada.Text & " " & Now)
+            MsgBox("Email de prueba enviado a " & txt_email.Text, vbInformation)
+        Catch ex As Exception
+            MsgBox("Error en el envio de email: " & ex.Message, vbCritical)
+        End Try
+    End Sub
+
+    Private Sub btn_ejemplo_conf_godaddy_Click(sender As Object, e As EventArgs) Handles btn_ejemplo_conf_godaddy.Click
+        txt_host_email.Text = "smtp.office365.com"
+        txt_puerto_email.Text = "587"
+        chk_ssl_envio_email.Checked = True
+    End Sub
+
+    Private Sub btn_ejemplo_conf_marcaria_Click(sender As Object, e As EventArgs) Handles btn_ejemplo_conf_marcaria.Click
+        txt_host_email.Text = "mail.marcaria.com"
+        txt_puerto_email.Text = "587"
+        chk_ssl_envio_email.Checked = True
+    End Sub
+
+    Private Sub btn_busar_chrome_Click(sender As Object, e As EventArgs) Handles btn_busar_chrome.Click
+        For Each chrome As String In {"C:\Program Files\Google\Chrome\Application\chrome.exe", "C:\Program Files (x86)\Google\Chrome\Application\chrome.exe", Environ("LOCALAPPDATA") & "\Google\Chrome\Application\chrome.exe"}
+            If File.Exists(chrome) Then
+                txt_acrobat_reader_ubicacion.Text = chrome
+                Exit Sub
+            End If
+        Next
+        MsgBox("No se encontro Google Chrome en esta maquina...", vbInformation)
+    End Sub
+
+    Private Sub tab_configura_pdf_Click(sender As Object, e As EventArgs) Handles tab_configura_pdf.Click
+
+    End Sub
 End Class

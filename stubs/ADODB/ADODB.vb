@@ -54,15 +54,12 @@ Public Class Connection
         Return rs
     End Function
 
-    ''' <summary>Only adSchemaTables: one row per base table, with TABLE_NAME and TABLE_TYPE.</summary>
+    ''' <summary>Only adSchemaTables: one row per base table of the current database, with TABLE_NAME and TABLE_TYPE.</summary>
     Public Function OpenSchema(Schema As SchemaEnum) As Recordset
-        Dim tablas As DataTable = Odbc.GetSchema("Tables")
-        Dim rs As New Recordset
-        rs.Tabla = tablas.Clone()
-        For Each fila As DataRow In tablas.Rows
-            If String.Equals(CStr(fila("TABLE_TYPE")), "TABLE", StringComparison.OrdinalIgnoreCase) Then rs.Tabla.ImportRow(fila)
-        Next
-        Return rs
+        ' Mono's ODBC provider has no GetSchema, so the standard INFORMATION_SCHEMA answers.
+        Dim comando As New Command With {.ActiveConnection = Me, .CommandText = "select TABLE_NAME, 'TABLE' as TABLE_TYPE from INFORMATION_SCHEMA.TABLES where TABLE_TYPE='BASE TABLE' and TABLE_SCHEMA=? order by TABLE_NAME"}
+        comando.Parameters.Append(comando.CreateParameter("base", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 128, Odbc.Database))
+        Return comando.Execute()
     End Function
 
     Public Sub Close()

@@ -12,12 +12,18 @@ Public Class Entorno
 
     Public Const EMPRESA As String = "EJEMPLO"
     Public Shared ReadOnly Raiz As String = "/C:/ZalvoTix-E"
-    Private Shared ReadOnly Registro As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), ".mono/registry/CurrentUser/software/vb and vba program settings/facturacion-e")
-    Private Shared ReadOnly Respaldo As String = Path.Combine(Path.GetTempPath(), "facturacion-e-ajustes")
+    Private Const Ajustes As String = "Software\VB and VBA Program Settings\Facturacion-E"
+    Private ReadOnly Respaldo As New Dictionary(Of String, Dictionary(Of String, Object))
 
     Public Sub New()
         Environment.CurrentDirectory = "/"
-        CopiarCarpeta(Registro, Respaldo)
+        Using raiz As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Ajustes)
+            For Each seccion As String In raiz.GetSubKeyNames()
+                Using clave As Microsoft.Win32.RegistryKey = raiz.OpenSubKey(seccion)
+                    Respaldo(seccion) = clave.GetValueNames().ToDictionary(Function(n) n, Function(n) clave.GetValue(n))
+                End Using
+            Next
+        End Using
         Dim db As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../001_FacturacionE/db"))
         For Each archivo As String In {"schema.sql", "datos_ejemplo.sql"}
             For Each sentencia As String In File.ReadAllText(Path.Combine(db, archivo)).Split({";" & vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -26,13 +32,23 @@ Public Class Entorno
         Next
     End Sub
 
+    ''' <summary>Puts the settings back through the registry, as the programs keep it.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        CopiarCarpeta(Respaldo, Registro)
-    End Sub
-
-    Private Shared Sub CopiarCarpeta(origen As String, destino As String)
-        If Directory.Exists(destino) Then Directory.Delete(destino, True)
-        My.Computer.FileSystem.CopyDirectory(origen, destino)
+        Using raiz As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Ajustes, True)
+            For Each seccion As String In raiz.GetSubKeyNames()
+                If Not Respaldo.ContainsKey(seccion) Then raiz.DeleteSubKeyTree(seccion)
+            Next
+            For Each seccion As KeyValuePair(Of String, Dictionary(Of String, Object)) In Respaldo
+                Using clave As Microsoft.Win32.RegistryKey = raiz.CreateSubKey(seccion.Key)
+                    For Each nombre As String In clave.GetValueNames()
+                        If Not seccion.Value.ContainsKey(nombre) Then clave.DeleteValue(nombre)
+                    Next
+                    For Each valor As KeyValuePair(Of String, Object) In seccion.Value
+                        clave.SetValue(valor.Key, valor.Value)
+                    Next
+                End Using
+            Next
+        End Using
     End Sub
 
     Public Shared Function Conexion() As OdbcConnection
