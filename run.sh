@@ -134,7 +134,10 @@ accion=${1:-}
 case "$accion" in
   test)
     instalar_paquetes; compilar; instalar_programas; iniciar_servicios; ajustes_empresa
-    cd / && LD_PRELOAD=$RUTAS dotnet test "$FUENTES/Facturacion-E.slnx" --no-build -nologo
+    resultado=0
+    cd / && LD_PRELOAD=$RUTAS dotnet test "$FUENTES/Facturacion-E.slnx" --no-build -nologo || resultado=$?
+    pkill -f "mono[^ ]* /C:/ZalvoTix-E/" || true   # programs the tests started that wait for a user
+    exit $resultado
     ;;
   start)
     [ $# -ge 2 ] || { echo "usage: ./run.sh start <program> [arguments]"; exit 2; }
