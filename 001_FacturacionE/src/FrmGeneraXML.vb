@@ -51,16 +51,7 @@ Public Class FrmGeneraXML
                 Do While Not det.EOF
                     Dim base As Double = Math.Round(valor(det, "cantidad") * valor(det, "precio"), 2)
                     Dim tarifa_linea As Double = If(texto(det, "conosiniva") = "S", tarifa, 0)
-                    xml.Element("detalles").Add(
-                        <detalle>
-                            <codigoPrincipal><%= texto(det, "codigo") %></codigoPrincipal>
-                            <descripcion><%= If(texto(det, "descripcionp") <> "", texto(det, "descripcionp"), texto(det, "descripcion_producto")) %></descripcion>
-                            <cantidad><%= numero6(valor(det, "cantidad")) %></cantidad>
-                            <precioUnitario><%= numero6(valor(det, "valorantesdesc")) %></precioUnitario>
-                            <descuento><%= dinero(valor(det, "cantidad") * (valor(det, "valorantesdesc") - valor(det, "precio"))) %></descuento>
-                            <precioTotalSinImpuesto><%= dinero(base) %></precioTotalSinImpuesto>
-                            <impuestos><%= impuesto(tarifa_linea, base) %></impuestos>
-                        </detalle>)
+                    xml.Element("detalles").Add(detalle("codigoPrincipal", det, descripcion(det), valor(det, "valorantesdesc"), valor(det, "cantidad") * (valor(det, "valorantesdesc") - valor(det, "precio")), base, tarifa_linea))
                     det.MoveNext()
                 Loop
                 det.Close()
@@ -102,16 +93,7 @@ Public Class FrmGeneraXML
                 Dim det As ADODB.Recordset = abrir(cn, "select det.*, pro.descripcion as descripcion_producto, pro.conosiniva from notacreditodet det left join productos pro on pro.codigo=det.codigo where det.refegreso=? order by det.ordenitem", numero)
                 Do While Not det.EOF
                     Dim base As Double = Math.Round(valor(det, "cantidad") * valor(det, "precio"), 2)
-                    xml.Element("detalles").Add(
-                        <detalle>
-                            <codigoInterno><%= texto(det, "codigo") %></codigoInterno>
-                            <descripcion><%= If(texto(det, "descripcionp") <> "", texto(det, "descripcionp"), texto(det, "descripcion_producto")) %></descripcion>
-                            <cantidad><%= numero6(valor(det, "cantidad")) %></cantidad>
-                            <precioUnitario><%= numero6(valor(det, "precio")) %></precioUnitario>
-                            <descuento>0.00</descuento>
-                            <precioTotalSinImpuesto><%= dinero(base) %></precioTotalSinImpuesto>
-                            <impuestos><%= impuesto(If(texto(det, "conosiniva") = "S", tarifa, 0), base) %></impuestos>
-                        </detalle>)
+                    xml.Element("detalles").Add(detalle("codigoInterno", det, descripcion(det), valor(det, "precio"), 0, base, If(texto(det, "conosiniva") = "S", tarifa, 0)))
                     det.MoveNext()
                 Loop
                 det.Close()
@@ -224,12 +206,9 @@ Public Class FrmGeneraXML
                 cab.Close()
                 Dim det As ADODB.Recordset = abrir(cn, "select det.*, pro.descripcion as descripcion_producto from egresodet det left join productos pro on pro.codigo=det.codigo and pro.cbodega=det.bodegas where det.refegreso=? order by det.ordenitem", factura)
                 Do While Not det.EOF
-                    xml...<detalles>.First().Add(
-                        <detalle>
-                            <codigoInterno><%= texto(det, "codigo") %></codigoInterno>
-                            <descripcion><%= If(texto(det, "descripcionp") <> "", texto(det, "descripcionp"), texto(det, "descripcion_producto")) %></descripcion>
-                            <cantidad><%= numero6(valor(det, "cantidad")) %></cantidad>
-                        </detalle>)
+                    Dim linea As XElement = detalle("codigoInterno", det, descripcion(det), 0, 0, 0, 0)
+                    linea.Elements().Skip(3).Remove()
+                    xml...<detalles>.First().Add(linea)
                     det.MoveNext()
                 Loop
                 det.Close()
@@ -275,16 +254,7 @@ Public Class FrmGeneraXML
                     Dim base As Double = Math.Round(valor(det, "cantidad") * valor(det, "precio"), 2)
                     Dim tarifa_linea As Double = If(texto(det, "conosiniva") = "S", tarifa, 0)
                     If tarifa_linea <> 0 Then con_iva += base Else sin_iva += base
-                    xml.Element("detalles").Add(
-                        <detalle>
-                            <codigoPrincipal><%= texto(det, "codigo") %></codigoPrincipal>
-                            <descripcion><%= texto(det, "descripcionp") %></descripcion>
-                            <cantidad><%= numero6(valor(det, "cantidad")) %></cantidad>
-                            <precioUnitario><%= numero6(valor(det, "precio")) %></precioUnitario>
-                            <descuento>0.00</descuento>
-                            <precioTotalSinImpuesto><%= dinero(base) %></precioTotalSinImpuesto>
-                            <impuestos><%= impuesto(tarifa_linea, base) %></impuestos>
-                        </detalle>)
+                    xml.Element("detalles").Add(detalle("codigoPrincipal", det, texto(det, "descripcionp"), valor(det, "precio"), 0, base, tarifa_linea))
                     det.MoveNext()
                 Loop
                 det.Close()
@@ -371,6 +341,27 @@ Public Class FrmGeneraXML
             Case 13 : Return "10"
             Case Else : Return "8"
         End Select
+    End Function
+
+    ''' <summary>
+    ''' A detail line of the document from its row; codigo names the element of the code, codigoPrincipal
+    ''' or codigoInterno as the schema asks.
+    ''' </summary>
+    Private Shared Function detalle(codigo As String, det As ADODB.Recordset, descripcion As String, precio As Double, descuento As Double, base As Double, tarifa As Double) As XElement
+        Return <detalle>
+                   <<%= codigo %>><%= texto(det, "codigo") %></>
+                   <descripcion><%= descripcion %></descripcion>
+                   <cantidad><%= numero6(valor(det, "cantidad")) %></cantidad>
+                   <precioUnitario><%= numero6(precio) %></precioUnitario>
+                   <descuento><%= dinero(descuento) %></descuento>
+                   <precioTotalSinImpuesto><%= dinero(base) %></precioTotalSinImpuesto>
+                   <impuestos><%= impuesto(tarifa, base) %></impuestos>
+               </detalle>
+    End Function
+
+    ''' <summary>The line's own description, or else the product's.</summary>
+    Private Shared Function descripcion(det As ADODB.Recordset) As String
+        Return If(texto(det, "descripcionp") <> "", texto(det, "descripcionp"), texto(det, "descripcion_producto"))
     End Function
 
     Private Shared Function total_impuesto(tarifa As Double, base As Double, iva As Double) As XElement

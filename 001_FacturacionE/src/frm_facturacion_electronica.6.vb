@@ -205,22 +205,28 @@ salir:
         lanzar_modo_documento("TKL")
     End Sub
 
-    ''' <summary>
-    ''' Runs an update of documentos_electronicos for one access key; valores go to the "?" before
-    ''' the key's. Every step of the row is cleared, as reiniciar_documentos_electronicos does.
-    ''' </summary>
-    Private Sub reiniciar_documento(clave As String, Optional cambios As String = "", Optional valores As String() = Nothing)
+    ''' <summary>Runs sql on the company's database, the values going to its "?" in order.</summary>
+    Private Sub ejecutar_con_parametros(sql As String, ParamArray valores() As String)
         Dim cnxn As New ADODB.Connection
         cnxn.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         cnxn.Open(Cadena_Conexion_SQL)
         Dim comando As New ADODB.Command
         comando.ActiveConnection = cnxn
-        comando.CommandText = "update documentos_electronicos Set " & cambios & "pdf_generado='NO',xml_generado='NO',xml_firmado='NO',xml_autorizado='NO',Documentos_enviados_email='NO', Documentos_subidos_ftp='NO',Respuesta_SRI='',Fecha_autorizacion=''" & If(cambios = "", ",Ultima_accion=''", "") & " where clave_acceso=?"
-        For Each valor As String In If(valores, New String() {}).Concat({clave})
+        comando.CommandText = sql
+        For Each valor As String In valores
             comando.Parameters.Append(comando.CreateParameter("valor", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 8000, valor))
         Next
         comando.Execute()
         cnxn.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Clears every step of one access key's row, as reiniciar_documentos_electronicos does; cambios
+    ''' sets more columns first, with valores for their "?".
+    ''' </summary>
+    Private Sub reiniciar_documento(clave As String, Optional cambios As String = "", Optional valores As String() = Nothing)
+        ejecutar_con_parametros("update documentos_electronicos Set " & cambios & "pdf_generado='NO',xml_generado='NO',xml_firmado='NO',xml_autorizado='NO',Documentos_enviados_email='NO', Documentos_subidos_ftp='NO',Respuesta_SRI='',Fecha_autorizacion=''" & If(cambios = "", ",Ultima_accion=''", "") & " where clave_acceso=?",
+                                If(valores, New String() {}).Concat({clave}).ToArray())
     End Sub
 
     Private Sub btn_reenviar_Click(sender As Object, e As EventArgs) Handles btn_reenviar.Click
@@ -276,15 +282,7 @@ salir:
         Dim fila As DataGridViewRow = fila_seleccionada()
         If fila Is Nothing Then Exit Sub
         If MsgBox("¿Esta seguro de eliminar el documento " & Trim(fila.Cells(2).Value) & " " & Trim(fila.Cells(3).Value) & " del listado de documentos electrónicos?", vbYesNo) <> MsgBoxResult.Yes Then Exit Sub
-        Dim cnxn As New ADODB.Connection
-        cnxn.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-        cnxn.Open(Cadena_Conexion_SQL)
-        Dim comando As New ADODB.Command
-        comando.ActiveConnection = cnxn
-        comando.CommandText = "delete from documentos_electronicos where clave_acceso=?"
-        comando.Parameters.Append(comando.CreateParameter("clave", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 8000, Trim(fila.Cells(4).Value)))
-        comando.Execute()
-        cnxn.Close()
+        ejecutar_con_parametros("delete from documentos_electronicos where clave_acceso=?", Trim(fila.Cells(4).Value))
         presentar_listado_documentos()
     End Sub
 
@@ -388,16 +386,7 @@ salir:
         End If
         Dim celular As String = Trim(InputBox("Nuevo celular de " & lbl_nombre_ws.Text & ":", "Celular...", lbl_cel_ws.Text))
         If celular = "" Then Exit Sub
-        Dim cnxn As New ADODB.Connection
-        cnxn.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-        cnxn.Open(Cadena_Conexion_SQL)
-        Dim comando As New ADODB.Command
-        comando.ActiveConnection = cnxn
-        comando.CommandText = "update clientes set celular=? where ruc=?"
-        comando.Parameters.Append(comando.CreateParameter("celular", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 8000, celular))
-        comando.Parameters.Append(comando.CreateParameter("ruc", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 8000, lbl_ruc_ws.Text))
-        comando.Execute()
-        cnxn.Close()
+        ejecutar_con_parametros("update clientes set celular=? where ruc=?", celular, lbl_ruc_ws.Text)
         lbl_cel_ws.Text = celular
         btn_whatsapp.Enabled = True
     End Sub
