@@ -106,7 +106,7 @@ Public Class FrmGeneraXML
     ''' INGRESONVCAB (sales note received); clave is its access key.
     ''' </summary>
     Public Sub generarxmlretencion(numero As String, mensaje As String, tabla As String, clave As String)
-        generar(numero, "", mensaje,
+        generar(numero, "RETENCION", mensaje,
             Function(cn, clave_documento)
                 Dim cab As ADODB.Recordset = abrir(cn, "select cab.*, pro.nombre, pro.direccion, pro.telefono, pro.email from " & tabla & " cab inner join proveedores pro on pro.ruc=cab.proveedor where cab.numeroretencion=?", numero)
                 Dim tarifa As Double = If(valor(cab, "tvaloriva") <> 0, Val(E_iva_empresa), 0)

@@ -327,18 +327,19 @@ Partial Public Class frm_facturacion_electronica
         End Try
     End Sub
     Public Sub colocar_en_si_enviados_email()
-        Dim Conexion_si As New ADODB.Connection
-        Conexion_si.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-        Conexion_si.Open(Cadena_Conexion_SQL)
-        Conexion_si.Execute("update documentos_electronicos set Documentos_enviados_email='SI' where Xml_autorizado='SI'")
-        Conexion_si.Close()
+        colocar_en_si_autorizados("Documentos_enviados_email")
     End Sub
 
     Public Sub colocar_en_si_subidos_ftp()
+        colocar_en_si_autorizados("Documentos_subidos_ftp")
+    End Sub
+
+    ''' <summary>Sets campo to SI on every authorized row.</summary>
+    Private Sub colocar_en_si_autorizados(campo As String)
         Dim Conexion_si As New ADODB.Connection
         Conexion_si.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         Conexion_si.Open(Cadena_Conexion_SQL)
-        Conexion_si.Execute("update documentos_electronicos set Documentos_subidos_ftp='SI' where Xml_autorizado='SI'")
+        Conexion_si.Execute("update documentos_electronicos set " & campo & "='SI' where Xml_autorizado='SI'")
         Conexion_si.Close()
     End Sub
     ''' <summary>

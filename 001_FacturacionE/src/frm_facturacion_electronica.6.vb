@@ -391,7 +391,7 @@ salir:
         btn_whatsapp.Enabled = True
     End Sub
 
-    ''' <summary>Opens an address with the viewer/browser of the configuration, as PDFs are opened.</summary>
+    ''' <summary>Opens a file or address with the viewer/browser of the configuration, as Load opens an existing PDF.</summary>
     Private Sub abrir_en_navegador(direccion As String)
         If File.Exists(G_Acrobat_reader_ubicacion) Then
             Shell(G_Acrobat_reader_ubicacion & " " & direccion, AppWinStyle.MaximizedFocus)
@@ -443,16 +443,7 @@ salir:
     Private Sub Timer_presenta_pdf_Tick(sender As Object, e As EventArgs) Handles Timer_presenta_pdf.Tick
         ' PDF mode: the PDF that FrmGeneraPDF has just written is opened as Load opens an existing one.
         Timer_presenta_pdf.Enabled = False
-        If System.IO.File.Exists(Variables_Globales.G_Acrobat_reader_ubicacion) Then
-            Shell(Variables_Globales.G_Acrobat_reader_ubicacion & " " & Variables_Globales.G_Directorio_pdfs & "\" & global_parametro_clave_acceso_a_generar_pdf & ".pdf", vbMaximizedFocus)
-        Else
-            Dim Proceso = New Process()
-            Proceso.StartInfo.FileName = Variables_Globales.G_Directorio_pdfs & "\" & global_parametro_clave_acceso_a_generar_pdf & ".pdf"
-            Proceso.StartInfo.UseShellExecute = True
-            Proceso.StartInfo.RedirectStandardOutput = False
-            Proceso.Start()
-            Proceso.Dispose()
-        End If
+        abrir_en_navegador(G_Directorio_pdfs & "\" & global_parametro_clave_acceso_a_generar_pdf & ".pdf")
     End Sub
 
     Private Sub Timer_finaliza_Tick(sender As Object, e As EventArgs) Handles Timer_finaliza.Tick

@@ -38,10 +38,14 @@ Public Class PdfTests
     Public Shared Function TextoPdf(clave As String) As String
         Dim pdf As String = Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/" & clave & ".pdf"
         If Not File.Exists(pdf) Then Return ""
+        Return Texto(pdf)
+    End Function
+
+    Public Shared Function Texto(pdf As String) As String
         Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim texto As String = p.StandardOutput.ReadToEnd()
+        Dim salida As String = p.StandardOutput.ReadToEnd()
         p.WaitForExit()
-        Return texto
+        Return salida
     End Function
 
     <Fact>

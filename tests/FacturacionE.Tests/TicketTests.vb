@@ -26,12 +26,7 @@ Public Class TicketTests
             Threading.Thread.Sleep(3000)
             If Not p.HasExited Then p.Kill()
         End Using
-        Return Directory.GetFiles(Tickets).Select(Function(t) PdfTests_texto(t)).ToArray()
-    End Function
-
-    Private Shared Function PdfTests_texto(pdf As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Return p.StandardOutput.ReadToEnd()
+        Return Directory.GetFiles(Tickets).Select(Function(t) PdfTests.Texto(t)).ToArray()
     End Function
 
     <Fact>
