@@ -135,8 +135,13 @@ case "$accion" in
   test)
     instalar_paquetes; compilar; instalar_programas; iniciar_servicios; ajustes_empresa
     resultado=0
-    cd / && LD_PRELOAD=$RUTAS dotnet test "$FUENTES/Facturacion-E.slnx" --no-build -nologo || resultado=$?
-    pkill -f "mono[^ ]* /C:/ZalvoTix-E/" || true   # programs the tests started that wait for a user
+    # The tests run in a process group of their own; ending it afterwards ends the programs they
+    # started that wait for a user, and nothing else.
+    cd /
+    LD_PRELOAD=$RUTAS setsid dotnet test "$FUENTES/Facturacion-E.slnx" --no-build -nologo </dev/null &
+    grupo=$!
+    wait $grupo || resultado=$?
+    kill -- -$grupo 2>/dev/null || true
     exit $resultado
     ;;
   start)

@@ -9,6 +9,10 @@ Public Class ConfiguracionTabsTests
     Private ReadOnly F As frm_facturacion_electronica = Entorno.Principal()
     Const Ftp As String = "/var/tmp/facturacion-e/ftp"
 
+    Public Sub New()
+        D.Mensajes.Clear()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         F.Dispose()
         D.Dispose()
@@ -104,11 +108,12 @@ Public Class ConfiguracionTabsTests
     <Fact>
     Public Sub Respaldar_en_la_nube_sube_respaldos_y_configuraciones()
         Vaciar(Ftp & "/respaldos")
+        Entorno.Clic(F, "btn_guardar_parametros")
         Entorno.Clic(F, "btn_respaldar_nube")
         Dim subidos As String() = Directory.GetFiles(Ftp & "/respaldos").Select(Function(a) Path.GetFileName(a)).ToArray()
         Assert.Contains("clientes-" & Entorno.EMPRESA & "-" & Format(Now, "yyyyMMdd") & ".txt", subidos)
         Assert.Contains("proveedores-" & Entorno.EMPRESA & "-" & Format(Now, "yyyyMMdd") & ".txt", subidos)
-        Assert.Contains(subidos, Function(a) a.EndsWith(".conf"))
+        Assert.Contains(Now.Year & "-" & Now.Month & "-" & Now.Day & "-" & Entorno.EMPRESA & "D.conf", subidos)
     End Sub
 
     <Fact>

@@ -37,6 +37,7 @@ Public Class ConfiguracionTests
     <Fact>
     Public Sub Modificar_carga_la_configuracion_y_los_datos_de_la_empresa()
         Using d As New Dialogos, f As frm_facturacion_electronica = Entorno.Principal()
+            Assert.Contains(d.Mensajes, Function(m) m.StartsWith("Entro en Modo configuración"))
             Assert.Equal(Entorno.EMPRESA, f.lbl_empresa_seleccionada.Text)
             Assert.True(f.opt_pruebas.Checked)
             Assert.Equal(1, Xml_ambiente_numero)

@@ -6,6 +6,10 @@ Public Class DatosTests
     Private ReadOnly D As New Dialogos
     Private ReadOnly F As frm_facturacion_electronica = Entorno.Principal()
 
+    Public Sub New()
+        D.Mensajes.Clear()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Entorno.Ejecutar("drop database if exists copia_prueba")
         F.Dispose()

@@ -98,7 +98,11 @@ Public Class DocumentosTests
         Entorno.Clic(F, "btn_enviar_documento__sri")
         Assert.Contains("El documento aun no esta firmado, no se puede enviar al SRI...", D.Mensajes)
         Global.Facturacion_E.My.MyProject.Forms.FrmGeneraXML.generarxmlfactura("001-001-000000001", "NO")
-        FirmaSriTests.Firmar(Factura).Save(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/firmados/" & Factura & ".xml")
+        Dim firmado As String = Entorno.Raiz & "/FIR-" & Factura & ".xml"
+        File.Delete(firmado)
+        ProgramasTests.Iniciar("firmarnuevo.exe", Entorno.EMPRESA & "D " & Factura).WaitForExit(30000)
+        Assert.True(Esperar(Function() File.Exists(firmado)))
+        File.Copy(firmado, Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/firmados/" & Factura & ".xml", True)
         Entorno.Ejecutar("update documentos_electronicos set Xml_firmado='SI' where Clave_acceso='" & Factura & "'")
         F.presentar_listado_documentos()
         Seleccionar(Factura)

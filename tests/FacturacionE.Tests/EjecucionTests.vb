@@ -67,4 +67,17 @@ Public Class EjecucionTests
         Assert.Contains("digito verificador", Entorno.Estado("detalle_autorizacion", errada))
         Assert.Equal("NO", Entorno.Estado("Xml_autorizado", errada))
     End Sub
+
+    <Fact>
+    Public Sub Ambiente_desconocido_detiene_la_revision_antes_de_enviar_al_sri()
+        Const nota As String = "0112202604179001122300110010010000000011234567817"
+        Entorno.Ejecutar("delete from documentos_electronicos where Clave_acceso<>'" & nota & "'")
+        Entorno.Ejecutar("update documentos_electronicos set Pdf_generado='SI', Xml_generado='SI', Xml_firmado='SI', Ambiente='Otro' where Clave_acceso='" & nota & "'")
+        Using f As frm_facturacion_electronica = Entorno.Principal()
+            f.chk_actualizar_cada_revision.Checked = False
+            Entorno.Invocar(f, "Timer_revisar_Tick", EventArgs.Empty)
+        End Using
+        Assert.Contains("En la tabla Documentos electronicos el campo ambiente tiene que estar Pruebas o Produccion", Dialogos.Mensajes)
+        Assert.Equal("", Entorno.Estado("Ultima_accion", nota))
+    End Sub
 End Class

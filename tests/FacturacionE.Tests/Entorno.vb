@@ -1,5 +1,6 @@
 Imports System.Data.Odbc
 Imports System.Reflection
+Imports System.Runtime.InteropServices
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -78,11 +79,26 @@ Public Class Entorno
         formulario.GetType().GetMethod(manejador, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(formulario, {formulario, argumentos})
     End Sub
 
-    ''' <summary>The main window as configuration mode leaves it with the sample company chosen.</summary>
+    ''' <summary>Sets the arguments that Command() reads, as the mono runtime keeps them for the process.</summary>
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(argc As Integer, <MarshalAs(UnmanagedType.LPArray, ArraySubType:=UnmanagedType.LPStr)> argv As String()) As Integer
+    End Function
+
+    ''' <summary>
+    ''' The main window as configuration mode leaves it: Load, started without arguments, lists the
+    ''' companies of the settings (a Dialogos answers its start message); then the sample company is
+    ''' chosen and Modificar clicked.
+    ''' </summary>
     Public Shared Function Principal() As frm_facturacion_electronica
         Dim f As New frm_facturacion_electronica
-        f.lst_empresas.Items.Add(EMPRESA)
-        f.lst_empresas.SelectedIndex = 0
+        Dim argumentos As String() = Environment.GetCommandLineArgs()
+        mono_runtime_set_main_args(1, {argumentos(0)})
+        Try
+            Invocar(f, "frm_facturacion_electronica_Load", EventArgs.Empty)
+        Finally
+            mono_runtime_set_main_args(argumentos.Length, argumentos)
+        End Try
+        f.lst_empresas.SelectedItem = EMPRESA
         Clic(f, "btn_modificar_empresa")
         Return f
     End Function

@@ -106,10 +106,10 @@ Public Class PdfTests
 
     <Fact>
     Public Sub Documento_sin_registro_no_escribe_pdf_y_deja_log()
-        Dim antes As Integer = Directory.GetFiles(Entorno.Raiz & "/log").Length
+        Dim inicio As Date = Now.AddSeconds(-1)
         Assert.Equal("", Generar("0112202601179001122300110010010000000991234567811", "001-001-000000099", "FA"))
-        Assert.True(Directory.GetFiles(Entorno.Raiz & "/log").Length > antes OrElse
-                    Directory.GetFiles(Entorno.Raiz & "/log").Any(Function(l) File.ReadAllText(l).Contains("001-001-000000099")))
+        Dim escritos = Directory.GetFiles(Entorno.Raiz & "/log").Where(Function(l) File.GetLastWriteTime(l) >= inicio)
+        Assert.Contains(escritos, Function(l) File.ReadAllText(l).Contains("001-001-000000099"))
     End Sub
 
     <Fact>

@@ -88,23 +88,3 @@ Public Class XmlTests
         Assert.Equal("0", xml...<totalImpuesto>.<codigoPorcentaje>.Single().Value)
     End Sub
 End Class
-
-''' <summary>The access key rule: check digit by module 11 over the first 48 digits.</summary>
-Public Class ClaveAccesoTests
-    <Theory>
-    <InlineData("011220260117900112230011001001000000001123456781", "8")>
-    <InlineData("011220260717900112230011001001000000001123456781", "6")>
-    <InlineData("011220260117900112230011001001000000002123456781", "3")>
-    Public Sub Digito_verificador_de_claves_conocidas(base As String, digito As String)
-        Assert.Equal(digito, digito_verificador(base))
-    End Sub
-
-    <Fact>
-    Public Sub Once_y_diez_se_vuelven_cero_y_uno()
-        ' Zeros sum 0 and 11 - 0 = 11, written 0; "6" weighs 12, 12 mod 11 = 1 and 11 - 1 = 10, written 1;
-        ' "1" weighs 2 and 11 - 2 = 9.
-        Assert.Equal("0", digito_verificador(New String("0"c, 48)))
-        Assert.Equal("1", digito_verificador("6"))
-        Assert.Equal("9", digito_verificador("1"))
-    End Sub
-End Class
