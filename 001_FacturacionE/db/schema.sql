@@ -61,7 +61,7 @@ CREATE TABLE notacreditocab (
 );
 DROP TABLE IF EXISTS notacreditodet;
 CREATE TABLE notacreditodet (
-  refegreso nvarchar(20), ordenitem int, codigo nvarchar(20), cantidad decimal(18,2), precio decimal(18,4), descripcionp nvarchar(300)
+  refegreso nvarchar(20), ordenitem int, codigo nvarchar(20), bodegas nvarchar(10), cantidad decimal(18,2), precio decimal(18,4), descripcionp nvarchar(300)
 );
 DROP TABLE IF EXISTS notacreditoNDcab;
 CREATE TABLE notacreditoNDcab (

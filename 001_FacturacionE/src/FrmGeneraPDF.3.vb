@@ -507,11 +507,13 @@ Partial Public Class FrmGeneraPDF
     ''' key, document and company blocks, datos (up to five lines, a left and a right text each), the
     ''' detail rows under columnas with a new page every 31 rows, notas (wrapped over the additional
     ''' information), adicional, and totales (label and amount) on the last page. Every page repeats
-    ''' all but the totals. An existing PDF is never rewritten.
+    ''' all but the totals. With tabla the detail rows go in a bordered table under a header row of
+    ''' columnas, a new page when it does not fit. An existing PDF is never rewritten.
     ''' </summary>
     Private Sub escribir_pdf(numerofac As String, tipo As String, titulo As String, numeroautoriza As String, fechaautoriza As String,
                              datos As List(Of String()), columnas As String(), posiciones As Single(), filas As List(Of String()),
-                             totales As List(Of String()), adicional As List(Of String), notas As List(Of String), Optional columna_reducida As Integer = -1)
+                             totales As List(Of String()), adicional As List(Of String), notas As List(Of String), Optional columna_reducida As Integer = -1,
+                             Optional tabla As Boolean = False)
         Dim nombre_pdf As String = G_Directorio_pdfs & "\" & numerofac & ".pdf"
         If System.IO.File.Exists(nombre_pdf) Then Exit Sub
         Dim barras As String = imagen_codigo_barras(numerofac, tipo)
@@ -588,29 +590,63 @@ Partial Public Class FrmGeneraPDF
                             cb.SetFontAndSize(bf, 6)
                             cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "Documento Generado en Sistemas INFACO de www.proveedor.example", 5, 5, 0)
                             cb.SetFontAndSize(bf, 8)
+                            If tabla Then Exit Sub
                             For i As Integer = 0 To columnas.Length - 1
                                 cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, columnas(i), posiciones(i), 460, 0)
                             Next
                         End Sub
                     pagina()
-                    Dim linea As Single = 450
-                    Dim contador_linea As Integer = 0
-                    For Each fila As String() In filas
-                        If contador_linea > 30 Then
+                    If tabla Then
+                        ' Each column runs from its position to the next one, the last to the right edge.
+                        Dim detalle As New PdfPTable(columnas.Length) With {.HeaderRows = 1}
+                        detalle.SetTotalWidth(Enumerable.Range(0, columnas.Length).Select(Function(i) If(i = columnas.Length - 1, 600, posiciones(i + 1)) - If(i = 0, 10, posiciones(i))).ToArray())
+                        For Each columna As String In columnas
+                            detalle.AddCell(New Phrase(columna, New iTextSharp.text.Font(bf, 8)))
+                        Next
+                        For Each fila As String() In filas
+                            For i As Integer = 0 To fila.Length - 1
+                                detalle.AddCell(New Phrase(fila(i), New iTextSharp.text.Font(bf, If(i = columna_reducida, 6, 8))))
+                            Next
+                        Next
+                        ' The rows go between the customer block (470) and the notes (150), the header row on every page.
+                        Dim desde As Integer = 1
+                        Do
+                            Dim alto As Single = detalle.GetRowHeight(0)
+                            Dim hasta As Integer = desde
+                            Do While hasta < detalle.Rows.Count AndAlso (hasta = desde OrElse alto + detalle.GetRowHeight(hasta) <= 320)
+                                alto += detalle.GetRowHeight(hasta)
+                                hasta += 1
+                            Loop
                             cb.EndText()
+                            detalle.WriteSelectedRows(0, 1, 10, 470, cb)
+                            detalle.WriteSelectedRows(desde, hasta, 10, 470 - detalle.GetRowHeight(0), cb)
+                            desde = hasta
+                            If desde >= detalle.Rows.Count Then Exit Do
                             document.NewPage()
                             pagina()
-                            linea = 450
-                            contador_linea = 0
-                        End If
-                        For i As Integer = 0 To fila.Length - 1
-                            If i = columna_reducida Then cb.SetFontAndSize(bf, 6)
-                            cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, fila(i), posiciones(i), linea, 0)
-                            cb.SetFontAndSize(bf, 8)
+                        Loop
+                        cb.BeginText()
+                        cb.SetFontAndSize(bf, 8)
+                    Else
+                        Dim linea As Single = 450
+                        Dim contador_linea As Integer = 0
+                        For Each fila As String() In filas
+                            If contador_linea > 30 Then
+                                cb.EndText()
+                                document.NewPage()
+                                pagina()
+                                linea = 450
+                                contador_linea = 0
+                            End If
+                            For i As Integer = 0 To fila.Length - 1
+                                If i = columna_reducida Then cb.SetFontAndSize(bf, 6)
+                                cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, fila(i), posiciones(i), linea, 0)
+                                cb.SetFontAndSize(bf, 8)
+                            Next
+                            linea -= 10
+                            contador_linea += 1
                         Next
-                        linea -= 10
-                        contador_linea += 1
-                    Next
+                    End If
                     For i As Integer = 0 To totales.Count - 1
                         cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, totales(i)(0), 400, 100 - i * 10, 0)
                         cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, totales(i)(1), 600, 100 - i * 10, 0)
@@ -720,7 +756,7 @@ Partial Public Class FrmGeneraPDF
                 cn.Close()
                 escribir_pdf(numerofac, "FA", "FACTURA N." & factura, numeroautoriza, fechaautoriza, datos,
                              New String() {"CODIGO", "CANT.", "DESCRIPCION", "P.UNITARIO", "DESC.", "P.TOTAL"}, {15, 80, 120, 420, 490, 550}, filas, totales, adicional, notas,
-                             If(G_reducir_fuente_descripcion_pdf, 2, -1))
+                             If(G_reducir_fuente_descripcion_pdf, 2, -1), G_formato_factura = "SRI_tablas")
             End Sub, "Genera PDF FA desde Facturacion-E.exe")
     End Sub
 
@@ -743,7 +779,7 @@ Partial Public Class FrmGeneraPDF
                     New String() {"VALOR IVA " & iva, Format(cab.Fields("tvaloriva").Value, "0.00")},
                     New String() {"VALOR TOTAL", Format(cab.Fields("tsubtotalconiva").Value + cab.Fields("tsubtotalsiniva").Value + cab.Fields("tvaloriva").Value, "0.00")}}
                 cab.Close()
-                Dim det As Recordset = AbreRecordsetPorRefegreso("select det.*, pro.descripcion as descripcion_producto from notacreditodet det left join productos pro on pro.codigo=det.codigo where det.refegreso=? order by det.ordenitem", cn, nota)
+                Dim det As Recordset = AbreRecordsetPorRefegreso("select det.*, pro.descripcion as descripcion_producto from notacreditodet det left join productos pro on pro.codigo=det.codigo and pro.cbodega=det.bodegas where det.refegreso=? order by det.ordenitem", cn, nota)
                 Dim filas As New List(Of String())
                 Do While det.EOF = False
                     Dim descripcion As String = texto(det.Fields("descripcionp").Value)

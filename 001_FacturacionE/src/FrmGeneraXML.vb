@@ -90,7 +90,7 @@ Public Class FrmGeneraXML
                         <%= info_adicional(texto(cab, "email"), texto(cab, "direccion"), texto(cab, "telefono")) %>
                     </notaCredito>
                 cab.Close()
-                Dim det As ADODB.Recordset = abrir(cn, "select det.*, pro.descripcion as descripcion_producto, pro.conosiniva from notacreditodet det left join productos pro on pro.codigo=det.codigo where det.refegreso=? order by det.ordenitem", numero)
+                Dim det As ADODB.Recordset = abrir(cn, "select det.*, pro.descripcion as descripcion_producto, pro.conosiniva from notacreditodet det left join productos pro on pro.codigo=det.codigo and pro.cbodega=det.bodegas where det.refegreso=? order by det.ordenitem", numero)
                 Do While Not det.EOF
                     Dim base As Double = Math.Round(valor(det, "cantidad") * valor(det, "precio"), 2)
                     xml.Element("detalles").Add(detalle("codigoInterno", det, descripcion(det), valor(det, "precio"), 0, base, If(texto(det, "conosiniva") = "S", tarifa, 0)))

@@ -119,4 +119,37 @@ Public Class PdfTests
         Generar("0112202604179001122300110010010000000011234567817", "001-001-000000001", "NC")
         Assert.Equal("anterior", File.ReadAllText(pdf))
     End Sub
+
+    ''' <summary>The rectangles drawn on the first page of a document's PDF.</summary>
+    Private Shared Function Rectangulos(clave As String) As Integer
+        Dim lector As New iTextSharp.text.pdf.PdfReader(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/" & clave & ".pdf")
+        Dim contenido As String = Text.Encoding.ASCII.GetString(lector.GetPageContent(1))
+        lector.Close()
+        Return Text.RegularExpressions.Regex.Matches(contenido, " re\b").Count
+    End Function
+
+    <Fact>
+    Public Sub Factura_con_formato_sri_con_tablas_pone_las_lineas_en_celdas()
+        Const clave As String = "0112202601179001122300110010010000000011234567818"
+        Principal.rb_formato_factura_sri.Checked = True
+        Principal.cargar_configuracion_a_variables_globales()
+        Generar(clave, "001-001-000000001", "FA")
+        Dim rectangulos_sri As Integer = Rectangulos(clave)
+        File.Delete(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/" & clave & ".pdf")
+        Principal.rb_formato_factura_sri_tablas.Checked = True
+        Principal.cargar_configuracion_a_variables_globales()
+        Dim tablas As String = Generar(clave, "001-001-000000001", "FA")
+        Assert.Contains("ARROZ FLOR 2 KG PROMOCION", tablas)
+        Assert.Equal(rectangulos_sri + 3 * 6, Rectangulos(clave))
+    End Sub
+
+    <Fact>
+    Public Sub Nota_de_credito_con_el_producto_en_dos_bodegas_lista_la_linea_una_vez()
+        Const clave As String = "0112202604179001122300110010010000000011234567817"
+        Entorno.Ejecutar("insert into productos values ('P001','B2','CUADERNO EN OTRA BODEGA','S','UNIDAD','')")
+        Dim texto As String = Generar(clave, "001-001-000000001", "NC")
+        Global.Facturacion_E.My.MyProject.Forms.FrmGeneraXML.generarxmlncredito("001-001-000000001", "NO")
+        Assert.Single(Text.RegularExpressions.Regex.Matches(texto, "P001"))
+        Assert.Single(Text.RegularExpressions.Regex.Matches(File.ReadAllText(Entorno.Raiz & "/ORI-" & clave & ".xml"), "<detalle>"))
+    End Sub
 End Class
