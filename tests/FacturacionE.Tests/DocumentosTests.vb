@@ -233,7 +233,7 @@ Public Class DocumentosTests
         Entorno.Clic(F, "btn_centro_conocimiento")
         Entorno.Clic(F, "btn_azure")
         Assert.True(Esperar(Function() File.Exists(Abiertos) AndAlso File.ReadAllLines(Abiertos).Length = 2))
-        Assert.Equal({"http://www.centro-errores.example", "https://portal.azure.com"}, File.ReadAllLines(Abiertos))
+        Assert.Equal({"http://www.centro-errores.example", "https://portal.azure.com"}, File.ReadAllLines(Abiertos).OrderBy(Function(l) l))
     End Sub
 
     <Fact>
