@@ -108,7 +108,7 @@ Public Class PdfTests
     Public Sub Documento_sin_registro_no_escribe_pdf_y_deja_log()
         Dim inicio As Date = Now.AddSeconds(-1)
         Assert.Equal("", Generar("0112202601179001122300110010010000000991234567811", "001-001-000000099", "FA"))
-        Dim escritos = Directory.GetFiles(Entorno.Raiz & "/log").Where(Function(l) File.GetLastWriteTime(l) >= inicio)
+        Dim escritos As IEnumerable(Of String) = Directory.GetFiles(Entorno.Raiz & "/log").Where(Function(l) File.GetLastWriteTime(l) >= inicio)
         Assert.Contains(escritos, Function(l) File.ReadAllText(l).Contains("001-001-000000099"))
     End Sub
 
