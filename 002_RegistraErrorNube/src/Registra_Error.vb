@@ -18,9 +18,9 @@ Public Class Registra_Error
                                             ByVal cadena_fin As String) As String
         Dim inicio, final As Integer
         ' IndexOf counts from 0 and Mid from 1, hence the +1. For "a[xy]b" with "[" and "]",
-        ' inicio is 3, final is 4, returning "xy".
+        ' inicio is 3, final is 4, returning "xy". The end is looked for after the start.
         inicio = (cadena.IndexOf(cadena_ini) + Len(cadena_ini) + 1)
-        final = (cadena.IndexOf(cadena_fin))
+        final = (cadena.IndexOf(cadena_fin, inicio - 1))
         Return Mid(cadena, inicio, final - inicio + 1)
     End Function
 
