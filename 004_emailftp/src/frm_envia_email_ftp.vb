@@ -132,6 +132,8 @@ Public Class frm_envia_email_ftp
                 My.Computer.FileSystem.WriteAllText("C:\ZalvoTix-E\log\log-envia_email_ftp-" & Now.Year & "-" & Now.Month & "-" & Now.Day & "-" & Now.ToString("hh.mm.ss") & ".txt", LinealogS & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, True)
 
             End Try
+            ' The message releases its attached files.
+            correo.Dispose() : cliente.Dispose()
 
 
             Timer_finaliza_programa.Enabled = True
@@ -172,7 +174,6 @@ Public Class frm_envia_email_ftp
                     ' No progress window (showUI False): Mono's VB run-time fails to build it and so uploads nothing.
                     My.Computer.Network.UploadFile(DIRPDF + "\" + CLAVEACCESO.Trim() + ".pdf", "ftp://" + FTP + "/misfacturas/" + CLAVEACCESO.Trim() + ".pdf", USUARIO, CLAVE, False, 500)
                     My.Computer.Network.UploadFile(DIRXML + "\" + CLAVEACCESO.Trim() + ".xml", "ftp://" + FTP + "/misfacturas/" + CLAVEACCESO.Trim() + ".xml", USUARIO, CLAVE, False, 500)
-                    Timer_finaliza_programa.Enabled = True
 
                 Catch ex As Exception
                     cambiar_estado_registro("Documentos_subidos_ftp", "NE", CLAVEACCESO)
@@ -233,10 +234,10 @@ Public Class frm_envia_email_ftp
                     My.Computer.FileSystem.WriteAllText("C:\ZalvoTix-E\log\log-envia_email_ftp-" & Now.Year & "-" & Now.Month & "-" & Now.Day & "-" & Now.ToString("hh.mm.ss") & ".txt", LinealogS & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, True)
                 End Try
 
-                Timer_finaliza_programa.Enabled = True
-
             End If
 
+            ' The program ends after the upload by either method, after a failed one, and with any other method value.
+            Timer_finaliza_programa.Enabled = True
         End If
     End Sub
 

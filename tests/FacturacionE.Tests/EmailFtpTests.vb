@@ -92,6 +92,11 @@ Public Class EmailFtpTests
         Assert.Equal("NE", Entorno.Estado("Documentos_subidos_ftp", Clave))
         Assert.True(Directory.GetFiles(Entorno.Raiz & "/log", "log-envia_email_ftp-*").Any(Function(l) File.ReadAllText(l).Contains("Enviando PDF al ftp metodo B")))
         Assert.Empty(Directory.GetFiles(Correo))
+        ' A failed upload by method A also ends the program: its closing timer is on when Load ends.
+        Using programa As Form = CType(Activator.CreateInstance(Reflection.Assembly.LoadFrom(Entorno.Raiz & "/email_ftp.exe").GetType("email_ftp.frm_envia_email_ftp")), Form)
+            Entorno.Cargar(programa, "frm_envia_email_ftp_Load", Argumentos_ftp("127.0.0.1:2199", "A").Replace("'", "").Split(" "c))
+            Assert.True(CType(programa.GetType().GetProperty("Timer_finaliza_programa", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(programa), Timer).Enabled)
+        End Using
     End Sub
 
     <Fact>

@@ -84,6 +84,17 @@ Public Class Entorno
     Private Shared Function mono_runtime_set_main_args(argc As Integer, <MarshalAs(UnmanagedType.LPArray, ArraySubType:=UnmanagedType.LPStr)> argv As String()) As Integer
     End Function
 
+    ''' <summary>Runs a form's Load as the program started with these arguments runs it.</summary>
+    Public Shared Sub Cargar(formulario As Form, manejador As String, ParamArray linea As String())
+        Dim argumentos As String() = Environment.GetCommandLineArgs()
+        mono_runtime_set_main_args(linea.Length + 1, {argumentos(0)}.Concat(linea).ToArray())
+        Try
+            Invocar(formulario, manejador, EventArgs.Empty)
+        Finally
+            mono_runtime_set_main_args(argumentos.Length, argumentos)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The main window as configuration mode leaves it: Load, started without arguments, lists the
     ''' companies of the settings (a Dialogos answers its start message); then the sample company is
@@ -91,13 +102,7 @@ Public Class Entorno
     ''' </summary>
     Public Shared Function Principal() As frm_facturacion_electronica
         Dim f As New frm_facturacion_electronica
-        Dim argumentos As String() = Environment.GetCommandLineArgs()
-        mono_runtime_set_main_args(1, {argumentos(0)})
-        Try
-            Invocar(f, "frm_facturacion_electronica_Load", EventArgs.Empty)
-        Finally
-            mono_runtime_set_main_args(argumentos.Length, argumentos)
-        End Try
+        Cargar(f, "frm_facturacion_electronica_Load")
         f.lst_empresas.SelectedItem = EMPRESA
         Clic(f, "btn_modificar_empresa")
         Return f
