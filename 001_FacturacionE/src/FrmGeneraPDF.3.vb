@@ -463,8 +463,11 @@ Partial Public Class FrmGeneraPDF
                     End Using
                 End Using
             End Using
+            cnn10.Close()
 
         Catch ex As Exception
+            ' A PDF left half written by the error is removed, so that the next call writes it again.
+            If System.IO.File.Exists(G_Directorio_pdfs & "\" & numerofac & ".pdf") Then System.IO.File.Delete(G_Directorio_pdfs & "\" & numerofac & ".pdf")
             My.Computer.FileSystem.CreateDirectory("C:\MMfirma-E\log\")
             Dim codigo As String = "Genera PDF ND desde Facturacion-E.exe"
             ' hh is a 12-hour clock, so errors at 03.05.09 in the morning and afternoon of the

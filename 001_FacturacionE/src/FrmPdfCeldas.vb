@@ -23,6 +23,8 @@ Public Class FrmPdfCeldas
         Dim texto As String = "Lorem ipsum dolor sit amet, consectetur adipiscing elit. Vestibulum a lorem at est lacinia dignissim. Donec sit amet tincidunt justo, vitae commodo turpis. Duis fringilla finibus ex, sed tincidunt ligula consequat sit amet. In sagittis lorem vitae orci efficitur placerat. Aliquam vel vestibulum metus. In vel lorem neque. Phasellus rutrum urna nec leo suscipit convallis. Pellentesque habitant morbi tristique senectus et netus et malesuada fames ac turpis egestas. Sed at est vulputate, pretium libero at, consectetur purus. Vivamus convallis fringilla urna in ullamcorper. Donec ut justo non turpis posuere condimentum. Quisque et pharetra nulla. Curabitur nec iaculis metus."
         Dim celda As New PdfPCell(New Phrase(texto))
         celda.Padding = 5
+        ' The cell's height depends on its width: the table's 50% of the width between the margins.
+        celda.Right = (doc.PageSize.Width - doc.LeftMargin - doc.RightMargin) * tabla.WidthPercentage / 100
 
         ' The padding subtracted here is read from tabla.DefaultCell, not from celda. Setting
         ' celda.Padding to 5 above does not change the amount taken off.
@@ -70,16 +72,16 @@ Public Class FrmPdfCeldas
         tabla.LockedWidth = True
         Dim x As Single = 100
         Dim y As Single = 400
-        contentByte.MoveTo(x, y)
-        ' Rows 0 to -1 means every row. (x, y) is the table's top-left corner in points from the
-        ' bottom-left of the page.
-        tabla.WriteSelectedRows(0, -1, x, y, contentByte)
         Dim celda As New PdfPCell()
         celda.Border = 0
         celda.FixedHeight = 100
         Dim texto As Phrase = New Phrase("Texto en la posición exacta")
         celda.AddElement(texto)
         tabla.AddCell(celda)
+        contentByte.MoveTo(x, y)
+        ' Rows 0 to -1 means every row, so the cell must be in the table first. (x, y) is the
+        ' table's top-left corner in points from the bottom-left of the page.
+        tabla.WriteSelectedRows(0, -1, x, y, contentByte)
         doc.Add(tabla)
         doc.Close()
         Console.WriteLine("PDF generado exitosamente.")
@@ -99,10 +101,12 @@ Public Class FrmPdfCeldas
         {"Texto largo que excede el tamaño de la celda 1", "Texto largo que excede el tamaño de la celda 2", "Texto largo que excede el tamaño de la celda 3", "Texto largo que excede el tamaño de la celda 4", "Texto largo que excede el tamaño de la celda 5", "Texto largo que excede el tamaño de la celda 6"},
         {"Texto 7", "Texto 8", "Texto 9", "Texto 10", "Texto 11", "Texto 12"}
         }
+        tabla.TotalWidth = doc.PageSize.Width - doc.LeftMargin - doc.RightMargin ' el ancho de cada columna da el alto de su celda
         For i As Integer = 0 To 2
             For j As Integer = 0 To 5
                 Dim celda As New PdfPCell(New Phrase(arrayTextos(i, j))) 'mandar el atriz con textos
                 celda.Padding = 5
+                celda.Right = tabla.AbsoluteWidths(j)
                 celda.MinimumHeight = celda.GetMaxHeight() - (tabla.DefaultCell.PaddingTop + tabla.DefaultCell.PaddingBottom)
                 tabla.AddCell(celda)
             Next j
@@ -131,10 +135,12 @@ Public Class FrmPdfCeldas
         {"Texto largo que excede el tamaño de la celda 1", "Texto largo que excede el tamaño de la celda 2", "Texto largo que excede el tamaño de la celda 3", "Texto largo que excede el tamaño de la celda 4", "Texto largo que excede el tamaño de la celda 5", "Texto largo que excede el tamaño de la celda 6"},
         {"Texto 7", "Texto 8", "Texto 9", "Texto 10", "Texto 11", "Texto 12"}
         }
+        tabla.TotalWidth = doc.PageSize.Width - doc.LeftMargin - doc.RightMargin ' el ancho de cada columna da el alto de su celda
         For i As Integer = 0 To 2
             For j As Integer = 0 To 5
                 Dim celda As New PdfPCell(New Phrase(arrayTextos(i, j))) 'mandar el atriz con textos
                 celda.Padding = 5
+                celda.Right = tabla.AbsoluteWidths(j)
                 celda.MinimumHeight = celda.GetMaxHeight() - (tabla.DefaultCell.PaddingTop + tabla.DefaultCell.PaddingBottom)
                 tabla.AddCell(celda)
             Next j
@@ -264,9 +270,9 @@ Public Class FrmPdfCeldas
         Dim contenido As PdfContentByte = writer.DirectContent
 
         Dim tabla As PdfPTable = New PdfPTable(3)
-        ' WriteSelectedRows needs a total width. A4 is 595 points wide, so each of the three
-        ' columns gets about 198.3 points.
-        tabla.TotalWidth = doc.PageSize.Width ' Ancho total de la página
+        ' WriteSelectedRows needs a total width. A4 is 595 points wide and the table starts at
+        ' x = 100 below, so it takes the 495 points left and each of the three columns gets 165.
+        tabla.TotalWidth = doc.PageSize.Width - 100 ' Ancho de la página desde x
 
         Dim x As Single = 100 ' Coordenada X de inicio en puntos
         Dim y As Single = 100 ' Coordenada Y de inicio en puntos
@@ -290,10 +296,14 @@ Public Class FrmPdfCeldas
         doc.Open()
 
         Dim tabla As New PdfPTable(3)
+        ' The table's share of the width between the margins, as the document will lay it out; a
+        ' cell's height is that of its text in its column's width.
+        tabla.TotalWidth = (doc.PageSize.Width - doc.LeftMargin - doc.RightMargin) * tabla.WidthPercentage / 100
 
         For i As Integer = 1 To 5
             Dim celda As New PdfPCell(New Phrase("Texto de lksdlkdjsljdf glkdfs jgkdsglkdjf glkdj fg   ldfgldksgfj dlf fdglkdfg lkdjfgkejemplo"))
-            Dim altoCelda As Single = celda.Height ' Obtener el alto de la celda
+            celda.Right = tabla.AbsoluteWidths(0)
+            Dim altoCelda As Single = celda.GetMaxHeight() ' Obtener el alto de la celda
             tabla.AddCell(celda)
             Console.WriteLine("Alto de la celda {0}: {1}", i, altoCelda)
         Next
@@ -313,11 +323,13 @@ Public Class FrmPdfCeldas
         Dim tabla As New PdfPTable(3)
 
         ' Five cells in three columns leave the second row incomplete. Rows holds only completed
-        ' rows, so the loop below adds up one row.
+        ' rows, so CompleteRow ends it with an empty cell; the heights also need the table's width.
         For i As Integer = 1 To 5
             Dim celda As New PdfPCell(New Phrase("Texto de ejemplo"))
             tabla.AddCell(celda)
         Next
+        tabla.CompleteRow()
+        tabla.TotalWidth = (doc.PageSize.Width - doc.LeftMargin - doc.RightMargin) * tabla.WidthPercentage / 100
 
         tabla.CalculateHeights(True)
         Dim altoTotal As Single = 0

@@ -10,11 +10,10 @@ Public Class Frm_Imprime_Ticketera
         If G_Impresora_ticketera.Trim <> "" Then
             Dim nPrintersAvailable As String
             nPrintersAvailable = "NO"
-            ' The match is exact and case-sensitive against the untrimmed setting, but the trimmed
-            ' name is what gets assigned. An empty setting skips this check and leaves the default
-            ' printer.
+            ' The match is exact and case-sensitive against the trimmed setting, the name that gets
+            ' assigned. An empty setting skips this check and leaves the default printer.
             For Each strPrinter As String In PrinterSettings.InstalledPrinters
-                If strPrinter = G_Impresora_ticketera Then
+                If strPrinter = G_Impresora_ticketera.Trim Then
                     nPrintersAvailable = "SI"
                 End If
             Next
@@ -265,6 +264,8 @@ Public Class Frm_Imprime_Ticketera
                 End If
             End If
 
+            ' Format writes the machine's decimal separator, so the amounts are read back with CDbl,
+            ' which takes it too (Val stops at a comma).
             pres_u = Format(rs.Fields("VALORANTESDESC").Value, "0.000")
             subtotal = Format(rs.Fields("CANTIDAD").Value * rs.Fields("VALORANTESDESC").Value, "0.000")
             pag_y2 = pag_y2 + 15
@@ -278,11 +279,11 @@ Public Class Frm_Imprime_Ticketera
 
             Dim offset2 As Double = e.Graphics.MeasureString(Format(pres_u, "0.00"), printFont).Width
 
-            e.Graphics.DrawString(Format(Val(pres_u), "0.00"), printFont, Brushes.Black, margen_left + 210 - offset2, pag_y2, New StringFormat())
+            e.Graphics.DrawString(Format(CDbl(pres_u), "0.00"), printFont, Brushes.Black, margen_left + 210 - offset2, pag_y2, New StringFormat())
 
             offset2 = e.Graphics.MeasureString(Format(subtotal, "0.00"), printFont).Width
 
-            e.Graphics.DrawString(Format(Val(subtotal), "0.00"), printFont, Brushes.Black, margen_left + 250 - offset2, pag_y2, New StringFormat())
+            e.Graphics.DrawString(Format(CDbl(subtotal), "0.00"), printFont, Brushes.Black, margen_left + 250 - offset2, pag_y2, New StringFormat())
 
             If Len(DESCRIPCION.Trim) > 20 Then
                 pag_y2 = pag_y2 + 15
@@ -305,7 +306,7 @@ Public Class Frm_Imprime_Ticketera
             End If
 
 
-            total = total + Val(Format(rs.Fields("CANTIDAD").Value * rs.Fields("precio").Value, "0.00"))
+            total = total + CDbl(Format(rs.Fields("CANTIDAD").Value * rs.Fields("precio").Value, "0.00"))
 
             rs.MoveNext()
         Loop

@@ -11,9 +11,8 @@ Public Class Frm_Imprime_Ticketera_lista
         If G_Impresora_ticketera.Trim <> "" Then
             Dim Impresora_encontrada As String = "NO"
             For Each Impresora As String In PrinterSettings.InstalledPrinters
-                ' Exact comparison against the untrimmed setting, so surrounding spaces make the
-                ' printer count as not found and nothing prints.
-                If Impresora = G_Impresora_ticketera Then
+                ' Exact comparison against the trimmed setting, the name that gets assigned below.
+                If Impresora = G_Impresora_ticketera.Trim Then
                     Impresora_encontrada = "SI"
                 End If
             Next
@@ -264,7 +263,8 @@ Public Class Frm_Imprime_Ticketera_lista
 
 
             ' Price and subtotal use VALORANTESDESC, the value before discount. For example, 3 ×
-            ' 1.25 gives "3.750", which prints as 3.75.
+            ' 1.25 gives "3.750", which prints as 3.75. Format writes the machine's decimal
+            ' separator, so they are read back with CDbl, which takes it too (Val stops at a comma).
             P_unitario = Format(rs.Fields("VALORANTESDESC").Value, "0.000")
 
             P_subtotal = Format(rs.Fields("CANTIDAD").Value * rs.Fields("VALORANTESDESC").Value, "0.000")
@@ -279,10 +279,10 @@ Public Class Frm_Imprime_Ticketera_lista
 
             ' Row values are right-aligned to margin+210 and margin+270, slightly off the column
             ' titles.
-            e.Graphics.DrawString(Format(Val(P_unitario), "0.00"), printFont, Brushes.Black, margen_izq + 210 - valor_medida, actual_line, New StringFormat)
+            e.Graphics.DrawString(Format(CDbl(P_unitario), "0.00"), printFont, Brushes.Black, margen_izq + 210 - valor_medida, actual_line, New StringFormat)
 
             valor_medida = (e.Graphics.MeasureString(Format(P_subtotal, "0.00"), printFont)).Width
-            e.Graphics.DrawString(Format(Val(P_subtotal), "0.00"), printFont, Brushes.Black, margen_izq + 270 - valor_medida, actual_line, New StringFormat)
+            e.Graphics.DrawString(Format(CDbl(P_subtotal), "0.00"), printFont, Brushes.Black, margen_izq + 270 - valor_medida, actual_line, New StringFormat)
             If Len(desc.Trim) > 20 Then
                 actual_line = actual_line + 15
                 e.Graphics.DrawString(Mid(desc, 21, 20), printFont, Brushes.Black, margen_izq, actual_line, New StringFormat)
@@ -295,7 +295,7 @@ Public Class Frm_Imprime_Ticketera_lista
 
             ' Adds quantity × discounted price, with each line rounded to two decimals before
             ' adding. For example, 3 × 0.333 = 0.999 adds 1.00.
-            A_suma_lista = A_suma_lista + Val(Format(rs.Fields("CANTIDAD").Value * rs.Fields("precio").Value, "0.00"))
+            A_suma_lista = A_suma_lista + CDbl(Format(rs.Fields("CANTIDAD").Value * rs.Fields("precio").Value, "0.00"))
             rs.MoveNext()
         End While
         rs.Close()

@@ -134,7 +134,7 @@ Partial Public Class frm_facturacion_electronica
                 If Registro.RecordCount > 0 Then
 
                     ' These checks only warn. The assignments below still run for a null field,
-                    ' and email is not checked at all.
+                    ' which reads as empty text, and email is not checked at all.
                     If IsDBNull(Registro.Fields("ruc").Value) Then
                         MsgBox("Ruc nulo")
                     End If
@@ -157,14 +157,14 @@ Partial Public Class frm_facturacion_electronica
                         MsgBox("Telefono nulo")
                     End If
 
-                    E_ruc_empresa = Registro.Fields("ruc").Value
-                    E_nombre_empresa = Registro.Fields("nombre").Value
-                    E_nombre_comercial = Registro.Fields("nombrecomercial").Value
-                    E_direccion_empresa = Registro.Fields("direccion").Value
-                    E_ciudad_empresa = Registro.Fields("ciudad").Value
-                    E_fax_empresa = Registro.Fields("fax").Value
-                    E_telefono_empresa = Registro.Fields("telefono").Value
-                    E_email_empresa = Registro.Fields("email").Value
+                    E_ruc_empresa = Registro.Fields("ruc").Value & ""
+                    E_nombre_empresa = Registro.Fields("nombre").Value & ""
+                    E_nombre_comercial = Registro.Fields("nombrecomercial").Value & ""
+                    E_direccion_empresa = Registro.Fields("direccion").Value & ""
+                    E_ciudad_empresa = Registro.Fields("ciudad").Value & ""
+                    E_fax_empresa = Registro.Fields("fax").Value & ""
+                    E_telefono_empresa = Registro.Fields("telefono").Value & ""
+                    E_email_empresa = Registro.Fields("email").Value & ""
                     E_ruc_empresa = Trim$(E_ruc_empresa)
                     E_nombre_empresa = Trim$(E_nombre_empresa)
                     E_nombre_comercial = Trim$(E_nombre_comercial)

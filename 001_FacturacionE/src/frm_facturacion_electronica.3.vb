@@ -152,7 +152,8 @@ Partial Public Class frm_facturacion_electronica
             ' is regenerated. Otherwise the PDF is generated below.
             If System.IO.File.Exists(Variables_Globales.G_Directorio_pdfs & "\" & LC_Clave_de_Acceso & ".pdf") Then
                 If System.IO.File.Exists(Variables_Globales.G_Acrobat_reader_ubicacion) Then
-                    Shell(Variables_Globales.G_Acrobat_reader_ubicacion & " " & Variables_Globales.G_Directorio_pdfs & "\" & LC_Clave_de_Acceso & ".pdf", vbMaximizedFocus)
+                    ' The reader and the PDF go as a program and its argument, so a space in either path stays inside it.
+                    Process.Start(New ProcessStartInfo(Variables_Globales.G_Acrobat_reader_ubicacion, argumento_linea_comando(Variables_Globales.G_Directorio_pdfs & "\" & LC_Clave_de_Acceso & ".pdf")) With {.UseShellExecute = False, .WindowStyle = ProcessWindowStyle.Maximized})
                 Else
                     ' Without the reader executable, ShellExecute opens the PDF with whatever
                     ' application Windows associates with the extension.
@@ -444,9 +445,10 @@ Preparar_listado_documentos:
         ' beforehand.
         If dlg_archivo.FileName = "" Then Exit Sub
         Try
-            Dim fs As New FileStream(dlg_archivo.FileName, FileMode.Open, FileAccess.Read)
-            pic_logo.Image = Image.FromStream(fs)
-            fs.Close()
+            ' The picture is copied off the file, which is closed even when it holds no image.
+            Using fs As New FileStream(dlg_archivo.FileName, FileMode.Open, FileAccess.Read)
+                pic_logo.Image = New Bitmap(Image.FromStream(fs))
+            End Using
             lbl_logo_en_texto.Text = dlg_archivo.FileName
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -474,8 +476,8 @@ Preparar_listado_documentos:
     End Sub
 
     Private Sub btn_agregar_empresa_Click(sender As Object, e As EventArgs) Handles btn_agregar_empresa.Click
-        ' With 100 entries already listed, adding is refused.
-        If Me.lst_empresas.Items.Count > 99 Then
+        ' With 99 entries already listed, adding is refused: Load reads the slots Empresa1 to Empresa99.
+        If Me.lst_empresas.Items.Count > 98 Then
             MsgBox("Esta versión de Facturacion-E soporta un máximo de 99 Empresas...", MsgBoxStyle.Information, "Restricción alcanzada...")
             Exit Sub
         End If

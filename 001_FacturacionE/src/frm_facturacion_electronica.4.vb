@@ -166,7 +166,7 @@ Partial Public Class frm_facturacion_electronica
         mensaje1 = "Cadena_Conexion_SQL=Provider=MSDataShape;DSN=" & Me.cmb_nombre_odbc_empresa.Text & Me.txt_directorio.Text + ";uid=sa;pwd=" & vbCrLf
         mensaje1 = mensaje1 + "Cadena_Conexion_SQL_Raiz=Provider=MSDataShape;DSN=" & Me.cmb_nombre_odbc_empresa.Text & Me.txt_directorio.Text + ";uid=sa;pwd=" & vbCrLf
         mensaje1 = mensaje1 + "G_Nombre_odbc=" & Me.cmb_nombre_odbc_empresa.Text & vbCrLf
-        mensaje1 = mensaje1 + "G_Clave_odbc=" & Me.txt_clave_odbc.Text & vbCrLf
+        mensaje1 = mensaje1 + "G_Clave_odbc=" & clave_protegida(Me.txt_clave_odbc.Text) & vbCrLf
         mensaje1 = mensaje1 + "G_Nombre_sistema_infaco=" & Me.txt_nombre_sistema_relacionado.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Directorio_empresa=" & Me.txt_directorio.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Estatus_facturacion=" & Me.cmb_facturacion_estatus.Text & vbCrLf
@@ -186,13 +186,13 @@ Partial Public Class frm_facturacion_electronica
         mensaje1 = mensaje1 + "G_Fecha_expiracion_firma=" & Me.txt_fecha_expiracion_firma.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Ftp_dominio=" & Me.txt_ftp_dominio.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Usuario_ftp_dominio=Kls_" & Me.txt_usuario_ftp_dominio.Text & vbCrLf
-        mensaje1 = mensaje1 + "G_Clave_ftp_dominio=g7#_" & Me.txt_clave_ftp_dominio.Text & vbCrLf
+        mensaje1 = mensaje1 + "G_Clave_ftp_dominio=g7#_" & clave_protegida(Me.txt_clave_ftp_dominio.Text) & vbCrLf
         mensaje1 = mensaje1 + "G_Web_descarga=" & Me.txt_web_descarga.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Metodo_FTP=" & Me.cmb_metodo_ftp.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Email_empresa=" & Me.txt_email.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Puerto_email=" & Me.txt_puerto_email.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Host_email=" & Me.txt_host_email.Text & vbCrLf
-        mensaje1 = mensaje1 + "G_Clave_email=5D$_" & Me.txt_clave_email.Text & vbCrLf
+        mensaje1 = mensaje1 + "G_Clave_email=5D$_" & clave_protegida(Me.txt_clave_email.Text) & vbCrLf
         mensaje1 = mensaje1 + "G_emails_reenvio_invisibles=" & Me.txt_emails_reenvio_invisibles.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Directorio_firmadas=" & Me.txt_directorio_firmadas.Text & vbCrLf
         mensaje1 = mensaje1 + "G_Directorio_autorizadas=" & Me.txt_directorio_autorizadas.Text & vbCrLf
@@ -323,6 +323,7 @@ Partial Public Class frm_facturacion_electronica
             Dim nombre As String = linea.Substring(0, igual)
             Dim valor As String = linea.Substring(igual + 1)
             If prefijos.ContainsKey(nombre) AndAlso valor.StartsWith(prefijos(nombre)) Then valor = valor.Substring(prefijos(nombre).Length)
+            If {"G_Clave_odbc", "G_Clave_ftp_dominio", "G_Clave_email"}.Contains(nombre) Then valor = clave_legible(valor)
             If campos.ContainsKey(nombre) Then campos(nombre).Text = valor
             If nombre = "G_Ambiente" Then opt_pruebas.Checked = (valor = "Pruebas") : opt_produccion.Checked = (valor <> "Pruebas")
             If nombre = "G_imprimir_descripcion_pdf" Then chk_incluir_descripcion_pdf.Checked = CBool(valor)
@@ -330,6 +331,20 @@ Partial Public Class frm_facturacion_electronica
         Next
         MsgBox("Se cargo la configuracion de " & dlg_configuraciones.FileName & ", revise los datos y presione el boton guardar...", vbInformation)
     End Sub
+
+    ''' <summary>A password as the configuration file keeps it: encrypted for this Windows user (DPAPI), in Base64.</summary>
+    Private Function clave_protegida(clave As String) As String
+        Return Convert.ToBase64String(ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(clave), Nothing, DataProtectionScope.CurrentUser))
+    End Function
+
+    ''' <summary>The password of a configuration file; a file written in clear text before gives its text as it is.</summary>
+    Private Function clave_legible(valor As String) As String
+        Try
+            Return System.Text.Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(valor), Nothing, DataProtectionScope.CurrentUser))
+        Catch ex As Exception
+            Return valor
+        End Try
+    End Function
 
     Private Sub btn_cargar_ejemplo_Click(sender As Object, e As EventArgs) Handles btn_cargar_ejemplo.Click
         txt_texto_agente_retencion.Text = "Agente de retención según resolución NAC-DNCRASC20-00000001"

@@ -25,7 +25,7 @@ Partial Public Class frm_facturacion_electronica
         oconexion_remota.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         oconexion_remota.Open(Cadena_Conexion_SQL)
         ' Every step reuses this one recordset, so each step closes it before the next step opens
-        ' it again.
+        ' it again, in its Catch as well when a row fails.
         Dim rsp As New ADODB.Recordset
         Dim cadena_busqueda As String = ""
         Dim cont As Integer
@@ -178,6 +178,7 @@ Partial Public Class frm_facturacion_electronica
             Next
             rsp.Close()
         Catch ex As Exception
+            If rsp.State = ADODB.ObjectStateEnum.adStateOpen Then rsp.Close()
             ' The log shows No_documento, Tipo and Clave as last assigned. If the error came while
             ' reading fields, they may still hold the previous row's values. Rows after the
             ' failing one wait for a later tick.
@@ -251,6 +252,7 @@ Partial Public Class frm_facturacion_electronica
             Next
             rsp.Close()
         Catch ex As Exception
+            If rsp.State = ADODB.ObjectStateEnum.adStateOpen Then rsp.Close()
             My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
             Dim Descripcion_Error As String
             Descripcion_Error = "Generando XML desde Facturacion-E.exe con linea_busqueda: " & cadena_busqueda & vbCrLf _
@@ -290,6 +292,7 @@ Partial Public Class frm_facturacion_electronica
             Next
             rsp.Close()
         Catch ex As Exception
+            If rsp.State = ADODB.ObjectStateEnum.adStateOpen Then rsp.Close()
             My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
             Dim Descripcion_Error As String
             ' This step reads only Clave, so only Clave is logged.
@@ -338,6 +341,7 @@ Partial Public Class frm_facturacion_electronica
             Next
             rsp.Close()
         Catch ex As Exception
+            If rsp.State = ADODB.ObjectStateEnum.adStateOpen Then rsp.Close()
             My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
             Dim Descripcion_Error As String
             Descripcion_Error = "FIRMANDO XML desde Facturacion-E.exe con linea_busqueda: " & cadena_busqueda & vbCrLf _
@@ -375,6 +379,7 @@ Partial Public Class frm_facturacion_electronica
                 ' corrected.
                 If Ambiente.Trim <> "Pruebas" And Ambiente.Trim <> "Produccion" Then
                     MsgBox("En la tabla Documentos electronicos el campo ambiente tiene que estar Pruebas o Produccion")
+                    rsp.Close() : oconexion_remota.Close()
                     Exit Sub
                 End If
                 ' This step writes only Ultima_accion, so a row stays in this query and is sent
@@ -385,6 +390,7 @@ Partial Public Class frm_facturacion_electronica
             Next
             rsp.Close()
         Catch ex As Exception
+            If rsp.State = ADODB.ObjectStateEnum.adStateOpen Then rsp.Close()
             My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
             Dim Descripcion_Error As String
             Descripcion_Error = "Envio primer WS desde Facturacion-E.exe con linea_busqueda: " & cadena_busqueda & vbCrLf _
@@ -427,6 +433,7 @@ Partial Public Class frm_facturacion_electronica
             Next
             rsp.Close()
         Catch ex As Exception
+            If rsp.State = ADODB.ObjectStateEnum.adStateOpen Then rsp.Close()
             My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
             Dim Descripcion_Error As String
             Descripcion_Error = "Envio segundo WS desde Facturacion-E.exe con linea_busqueda: " & cadena_busqueda & vbCrLf _
@@ -473,6 +480,7 @@ Partial Public Class frm_facturacion_electronica
                 If Not File.Exists(G_Directorio_autorizadas.Trim & "\" & Clave.Trim & ".xml") Then
                     rst = File.OpenText(G_Directorio_firmadas & "\" & Clave.Trim & ".xml")
                     contenido_xml = rst.ReadToEnd
+                    rst.Close()
                     inicio_xml = "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbCrLf
                     inicio_xml = inicio_xml & "<autorizacion>" & vbCrLf
                     inicio_xml = inicio_xml & "<estado>AUTORIZADO</estado>" & vbCrLf
@@ -498,6 +506,7 @@ Partial Public Class frm_facturacion_electronica
             Next
             rsp.Close()
         Catch ex As Exception
+            If rsp.State = ADODB.ObjectStateEnum.adStateOpen Then rsp.Close()
             My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
             Dim Descripcion_Error As String
             Descripcion_Error = "Generando XML autorizado Facturacion-E.exe con linea_busqueda: " & cadena_busqueda & vbCrLf _
@@ -586,6 +595,7 @@ Partial Public Class frm_facturacion_electronica
             Next
             rsp.Close()
         Catch ex As Exception
+            If rsp.State = ADODB.ObjectStateEnum.adStateOpen Then rsp.Close()
             My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
             Dim Descripcion_Error As String
             Descripcion_Error = "Envio por email desde Facturacion-E.exe con linea_busqueda: " & cadena_busqueda & vbCrLf _
@@ -665,6 +675,7 @@ Partial Public Class frm_facturacion_electronica
             Next
             rsp.Close()
         Catch ex As Exception
+            If rsp.State = ADODB.ObjectStateEnum.adStateOpen Then rsp.Close()
             My.Computer.FileSystem.CreateDirectory("C:\ZalvoTix-E\log\")
             Dim Descripcion_Error As String
             Descripcion_Error = "Envio FTP desde Facturacion-E.exe con linea_busqueda: " & cadena_busqueda & vbCrLf _

@@ -31,7 +31,10 @@ Partial Public Class frm_facturacion_electronica
 
         ' Only the first row is read. For the retention queries, ORDER BY FECHA DESC makes that
         ' the newest matching document. A null e-mail returns "." and skips the format check, but
-        ' both objects are still closed at salir.
+        ' both objects are still closed at salir. A type not listed above opens no query, and a
+        ' number with no row finds none; both return "." as well.
+        If rs.State = ADODB.ObjectStateEnum.adStateClosed Then buscar_email_cliente = "." : cnxn.Close() : Exit Function
+        If rs.EOF Then buscar_email_cliente = "." : GoTo salir
         If IsDBNull(rs.Fields("email").Value) = True Then buscar_email_cliente = "." : GoTo salir
         ' Any value that fails the format check is also returned as ".", so callers get "." for
         ' both a missing and an unusable address.
@@ -133,7 +136,7 @@ salir:
             ' The PDF file name is the trimmed value of column 4 of the current row.
             If File.Exists(G_Directorio_pdfs + "\" + Trim(Dgv_listado_documentos.CurrentRow.Cells(4).Value) + ".pdf") Then
                 If File.Exists(G_Acrobat_reader_ubicacion) Then
-                    Shell(G_Acrobat_reader_ubicacion + " " + G_Directorio_pdfs + "\" + Trim(Dgv_listado_documentos.CurrentRow.Cells(4).Value) + ".pdf", AppWinStyle.MaximizedFocus)
+                    Process.Start(New ProcessStartInfo(G_Acrobat_reader_ubicacion, argumento_linea_comando(G_Directorio_pdfs + "\" + Trim(Dgv_listado_documentos.CurrentRow.Cells(4).Value) + ".pdf")) With {.UseShellExecute = False, .WindowStyle = ProcessWindowStyle.Maximized})
                 Else
                     AproceedorPDF = New Process()
                     Archivo_Pdf = G_Directorio_pdfs + "\" + Trim(Dgv_listado_documentos.CurrentRow.Cells(4).Value) + ".pdf"
@@ -394,7 +397,7 @@ salir:
     ''' <summary>Opens a file or address with the viewer/browser of the configuration, as Load opens an existing PDF.</summary>
     Private Sub abrir_en_navegador(direccion As String)
         If File.Exists(G_Acrobat_reader_ubicacion) Then
-            Shell(G_Acrobat_reader_ubicacion & " " & direccion, AppWinStyle.MaximizedFocus)
+            Process.Start(New ProcessStartInfo(G_Acrobat_reader_ubicacion, argumento_linea_comando(direccion)) With {.UseShellExecute = False, .WindowStyle = ProcessWindowStyle.Maximized})
         Else
             Dim Proceso As New Process()
             Proceso.StartInfo.FileName = direccion

@@ -142,9 +142,10 @@ Partial Public Class frm_facturacion_electronica
             ' A blank path or a failed read leaves the picture box showing whatever image it
             ' already held.
             If lbl_logo_en_texto.Text.Trim <> "" Then
-                Dim input = New System.IO.FileStream(lbl_logo_en_texto.Text, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                pic_logo.Image = System.Drawing.Image.FromStream(input)
-                input.Close()
+                ' The picture is copied off the file, which is closed even when it holds no image.
+                Using input = New System.IO.FileStream(lbl_logo_en_texto.Text, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+                    pic_logo.Image = New System.Drawing.Bitmap(System.Drawing.Image.FromStream(input))
+                End Using
             End If
         Catch ex As Exception
             MsgBox("No se encontro archivo de logo...")

@@ -31,6 +31,11 @@ Public Enum ParameterDirectionEnum
     adParamInput = 1
 End Enum
 
+Public Enum ObjectStateEnum
+    adStateClosed = 0
+    adStateOpen = 1
+End Enum
+
 Public Enum SchemaEnum
     adSchemaTables = 20
 End Enum
@@ -78,8 +83,11 @@ End Class
 Public Class Recordset
     Friend Tabla As New DataTable
     Private Posicion As Integer
+    ''' <summary>Open while it holds rows of a query, as ADO has it: a statement that returns no rows leaves it closed.</summary>
+    Public ReadOnly Property State As ObjectStateEnum
 
     Public Sub Open(Source As Object, Optional ActiveConnection As Object = Nothing, Optional CursorType As CursorTypeEnum = CursorTypeEnum.adOpenUnspecified, Optional LockType As LockTypeEnum = LockTypeEnum.adLockUnspecified)
+        If State = ObjectStateEnum.adStateOpen Then Throw New InvalidOperationException("No se permite realizar la operacion si el objeto esta abierto.")
         Dim comando As OdbcCommand
         If TypeOf Source Is Command Then
             comando = DirectCast(Source, Command).Preparar()
@@ -101,6 +109,7 @@ Public Class Recordset
                 Tabla.Rows.Add(valores)
             End While
         End Using
+        _State = If(Tabla.Columns.Count > 0, ObjectStateEnum.adStateOpen, ObjectStateEnum.adStateClosed)
     End Sub
 
     Public ReadOnly Property RecordCount As Integer
@@ -131,7 +140,9 @@ Public Class Recordset
     End Function
 
     Public Sub Close()
+        If State = ObjectStateEnum.adStateClosed Then Throw New InvalidOperationException("No se permite realizar la operacion si el objeto esta cerrado.")
         Tabla = New DataTable
+        _State = ObjectStateEnum.adStateClosed
     End Sub
 End Class
 

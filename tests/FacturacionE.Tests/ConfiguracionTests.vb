@@ -44,6 +44,11 @@ Public Class ConfiguracionTests
             Assert.Equal("C:\ZalvoTix-E\firma\" & Entorno.EMPRESA & "D", f.lbl_directorio_firma_path.Text)
             Assert.Contains("E_ruc_empresa: 1790011223001", f.lst_variables_globales.Items.Cast(Of String))
             Assert.Equal(1, f.tabc_principal.SelectedIndex)
+            ' A company row with no fax, phone or e-mail still loads.
+            Entorno.Ejecutar("update empresas set fax=NULL, telefono=NULL, email=NULL")
+            Entorno.Clic(f, "btn_modificar_empresa")
+            Assert.Contains("Fax nulo", d.Mensajes)
+            Assert.Contains("E_telefono_empresa: ", f.lst_variables_globales.Items.Cast(Of String))
         End Using
     End Sub
 
@@ -58,7 +63,9 @@ Public Class ConfiguracionTests
             Assert.Equal("30", GetSetting("Facturacion-E", Entorno.EMPRESA, "Segundos_de_espera"))
             Dim conf As String = File.ReadAllText("C:\ZalvoTix-E\configuraciones\" & Now.Year & "-" & Now.Month & "-" & Now.Day & "-" & Entorno.EMPRESA & "D.conf")
             Assert.Contains("G_Ambiente=Produccion", conf)
-            Assert.Contains("G_Clave_ftp_dominio=g7#_secreta", conf)
+            Assert.Contains("G_Clave_ftp_dominio=g7#_", conf)
+            Assert.DoesNotContain("secreta", conf)
+            Assert.DoesNotContain(GetSetting("Facturacion-E", Entorno.EMPRESA, "Clave_email"), conf)
         End Using
     End Sub
 

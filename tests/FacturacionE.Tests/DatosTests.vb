@@ -91,6 +91,8 @@ Public Class DatosTests
     <Fact>
     Public Sub Celdas_en_pdf_cada_boton_escribe_su_pdf()
         Console.SetIn(New StringReader(""))
+        Dim consola As New StringWriter
+        Console.SetOut(consola)
         Dim pdfs As String() = {"/z:/output.pdf", "/z:/output1.pdf", "/z:/output2.pdf", "/z:/output3.pdf", "/z:/output4.pdf", "/z:/output5.pdf", "/z:/output6.pdf", "/z:/output7.pdf", "/tabla.pdf", "/ruta_del_archivo.pdf", "/z:/tabla.pdf", "/z:/alto_tabla.pdf"}
         For Each pdf As String In pdfs
             File.Delete(pdf)
@@ -105,9 +107,21 @@ Public Class DatosTests
             End Try
         Next
         celdas.Close()
+        Console.SetOut(New StreamWriter(Console.OpenStandardOutput()) With {.AutoFlush = True})
         For Each pdf As String In pdfs
             Assert.True(File.ReadAllText(pdf).StartsWith("%PDF"), pdf)
         Next
+        ' The cell is drawn at its place as well as in the flow of the page.
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(PdfTests.Texto("/z:/output2.pdf"), "Texto en la posici").Count)
+        ' The bordered table starting at x = 100 ends within the A4 page.
+        Assert.True(PdfTests.Rectangulos("/ruta_del_archivo.pdf").Max(Function(r) r(0) + r(2)) <= iTextSharp.text.PageSize.A4.Width)
+        ' The reported heights are those of the cells and rows drawn: every row of the height table, the last one completed.
+        Dim alto_celda As Single = Single.Parse(Text.RegularExpressions.Regex.Match(consola.ToString(), "Alto de la celda 1: (\S+)").Groups(1).Value)
+        Assert.Equal(PdfTests.Rectangulos("/z:/tabla.pdf")(0)(3), alto_celda, 1)
+        Dim celdas_alto_tabla As Single()() = PdfTests.Rectangulos("/z:/alto_tabla.pdf")
+        Assert.Equal(6, celdas_alto_tabla.Length)
+        Dim alto_tabla As Single = Single.Parse(Text.RegularExpressions.Regex.Match(consola.ToString(), "Alto total de la tabla: (\S+)").Groups(1).Value)
+        Assert.Equal(celdas_alto_tabla(0)(3) + celdas_alto_tabla(3)(3), alto_tabla, 1)
     End Sub
 
     <Fact>

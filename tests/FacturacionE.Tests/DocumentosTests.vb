@@ -128,6 +128,18 @@ Public Class DocumentosTests
     End Sub
 
     <Fact>
+    Public Sub Reenviar_email_sin_correo_del_cliente_avisa()
+        ' A purchase liquidation, a type with no customer, and an invoice number with no row.
+        Seleccionar("0112202603179001122300110010010000000011234567810")
+        Entorno.Clic(F, "btn_reenviar_email_cliente")
+        Entorno.Ejecutar("update documentos_electronicos set Numero_documento='001-001-000000099' where Clave_acceso='" & Factura & "'")
+        F.presentar_listado_documentos()
+        Seleccionar(Factura)
+        Entorno.Clic(F, "btn_reenviar_email_cliente")
+        Assert.Equal(2, D.Mensajes.Where(Function(m) m = "El cliente no tiene un email valido...").Count())
+    End Sub
+
+    <Fact>
     Public Sub Eliminar_pide_confirmacion()
         D.Respuesta = DialogResult.No
         Entorno.Clic(F, "btn_eliminar")

@@ -69,6 +69,20 @@ Public Class EjecucionTests
     End Sub
 
     <Fact>
+    Public Sub Fila_con_un_nulo_no_detiene_los_pasos_siguientes()
+        Const nula As String = "0112202604179001122300110010010000000011234567817"
+        Const factura As String = "0112202601179001122300110010010000000011234567818"
+        Entorno.Ejecutar("delete from documentos_electronicos where Clave_acceso not in ('" & nula & "','" & factura & "')")
+        Entorno.Ejecutar("update documentos_electronicos set Ultima_accion=NULL, Xml_generado='SI', Xml_firmado='SI', Respuesta_SRI='AUTORIZADO' where Clave_acceso='" & nula & "'")
+        Entorno.Ejecutar("update documentos_electronicos set Pdf_generado='SI' where Clave_acceso='" & factura & "'")
+        Using f As frm_facturacion_electronica = Entorno.Principal()
+            f.chk_actualizar_cada_revision.Checked = False
+            Entorno.Invocar(f, "Timer_revisar_Tick", EventArgs.Empty)
+        End Using
+        Assert.Equal("SI", Entorno.Estado("Xml_generado", factura))
+    End Sub
+
+    <Fact>
     Public Sub Ambiente_desconocido_detiene_la_revision_antes_de_enviar_al_sri()
         Const nota As String = "0112202604179001122300110010010000000011234567817"
         Entorno.Ejecutar("delete from documentos_electronicos where Clave_acceso<>'" & nota & "'")

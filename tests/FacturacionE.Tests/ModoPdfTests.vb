@@ -32,6 +32,23 @@ Public Class ModoPdfTests
     End Sub
 
     <Fact>
+    Public Sub Visor_y_pdf_en_carpetas_con_espacios_reciben_el_pdf_como_un_argumento()
+        ' A viewer that writes down each argument it gets, in a folder with a space, as the PDF folder.
+        Dim visor As String = Entorno.Raiz & "/visor con espacios"
+        Directory.CreateDirectory(visor)
+        File.WriteAllText(visor & "/visor", "#!/bin/sh" & vbLf & "printf '[%s]\n' ""$@"" > '" & visor & "/argumentos.txt'" & vbLf)
+        Process.Start("chmod", "+x """ & visor & "/visor""").WaitForExit()
+        Directory.CreateDirectory(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs con espacios")
+        File.WriteAllText(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs con espacios/" & Clave & ".pdf", "%PDF-1.4")
+        SaveSetting("Facturacion-E", Entorno.EMPRESA, "Acrobat_reader_ubicacion", "C:\ZalvoTix-E\visor con espacios\visor")
+        SaveSetting("Facturacion-E", Entorno.EMPRESA, "Directorio_pdfs", "C:\ZalvoTix-E\Docs\" & Entorno.EMPRESA & "\pdfs con espacios")
+        Using p As Process = ProgramasTests.Iniciar("FE/Facturacion-E.exe", "PDF " & Clave & " FACTURA 001-001-000000001 " & Entorno.EMPRESA)
+            Assert.True(p.WaitForExit(90000))
+        End Using
+        Assert.Equal({"[C:\ZalvoTix-E\Docs\" & Entorno.EMPRESA & "\pdfs con espacios\" & Clave & ".pdf]"}, File.ReadAllLines(visor & "/argumentos.txt"))
+    End Sub
+
+    <Fact>
     Public Sub Tipo_desconocido_no_abre_nada()
         Using p As Process = ProgramasTests.Iniciar("FE/Facturacion-E.exe", "PDF " & Clave & " PROFORMA 001-001-000000001 " & Entorno.EMPRESA)
             Assert.False(p.WaitForExit(25000))

@@ -113,6 +113,22 @@ Public Class PdfTests
     End Sub
 
     <Fact>
+    Public Sub Nota_de_debito_y_sin_email_del_cliente_no_deja_pdf()
+        Const nota As String = "0112202605179001122300110010010000000011234567812"
+        Entorno.Ejecutar("insert into notacreditoNDcab values ('001-001-000000001','2026-12-01','1710034065',10,0,1.5)")
+        Entorno.Ejecutar("insert into notacreditoNDdet values ('001-001-000000001','P001',2,5,'INTERES POR MORA')")
+        Dim texto As String = Generar(nota, "001-001-000000001", "ND")
+        Assert.Contains("NOTA DE DEBITO N.001-001-000000001", texto)
+        Assert.Matches("INTERES POR MORA\s+5.00\s+10.00", texto)
+        Assert.Matches("VALOR TOTAL\s+11.50", texto)
+        ' An error while drawing leaves no PDF, so the next review writes it again.
+        File.Delete(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/" & nota & ".pdf")
+        Entorno.Ejecutar("update clientes set email=NULL where ruc='1710034065'")
+        Generar(nota, "001-001-000000001", "ND")
+        Assert.False(File.Exists(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/" & nota & ".pdf"))
+    End Sub
+
+    <Fact>
     Public Sub Pdf_existente_no_se_reescribe()
         Dim pdf As String = Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/0112202604179001122300110010010000000011234567817.pdf"
         File.WriteAllText(pdf, "anterior")
@@ -120,12 +136,17 @@ Public Class PdfTests
         Assert.Equal("anterior", File.ReadAllText(pdf))
     End Sub
 
-    ''' <summary>The rectangles drawn on the first page of a document's PDF.</summary>
-    Private Shared Function Rectangulos(clave As String) As Integer
-        Dim lector As New iTextSharp.text.pdf.PdfReader(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/" & clave & ".pdf")
+    ''' <summary>The rectangles drawn on the first page of a PDF, each as x, y, width and height.</summary>
+    Public Shared Function Rectangulos(pdf As String) As Single()()
+        Dim lector As New iTextSharp.text.pdf.PdfReader(pdf)
         Dim contenido As String = Text.Encoding.ASCII.GetString(lector.GetPageContent(1))
         lector.Close()
-        Return Text.RegularExpressions.Regex.Matches(contenido, " re\b").Count
+        Return Text.RegularExpressions.Regex.Matches(contenido, "(\S+) (\S+) (\S+) (\S+) re\b").Cast(Of Text.RegularExpressions.Match).Select(
+            Function(m) m.Groups.Cast(Of Text.RegularExpressions.Group).Skip(1).Select(Function(g) Single.Parse(g.Value, Globalization.CultureInfo.InvariantCulture)).ToArray()).ToArray()
+    End Function
+
+    Private Shared Function Rectangulos_documento(clave As String) As Integer
+        Return Rectangulos(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/" & clave & ".pdf").Length
     End Function
 
     <Fact>
@@ -134,13 +155,13 @@ Public Class PdfTests
         Principal.rb_formato_factura_sri.Checked = True
         Principal.cargar_configuracion_a_variables_globales()
         Generar(clave, "001-001-000000001", "FA")
-        Dim rectangulos_sri As Integer = Rectangulos(clave)
+        Dim rectangulos_sri As Integer = Rectangulos_documento(clave)
         File.Delete(Entorno.Raiz & "/Docs/" & Entorno.EMPRESA & "/pdfs/" & clave & ".pdf")
         Principal.rb_formato_factura_sri_tablas.Checked = True
         Principal.cargar_configuracion_a_variables_globales()
         Dim tablas As String = Generar(clave, "001-001-000000001", "FA")
         Assert.Contains("ARROZ FLOR 2 KG PROMOCION", tablas)
-        Assert.Equal(rectangulos_sri + 3 * 6, Rectangulos(clave))
+        Assert.Equal(rectangulos_sri + 3 * 6, Rectangulos_documento(clave))
     End Sub
 
     <Fact>

@@ -63,6 +63,33 @@ Public Class TicketTests
     End Sub
 
     <Fact>
+    Public Sub Con_coma_decimal_el_ticket_y_la_lista_imprimen_los_centavos()
+        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Using d As New Dialogos, f As frm_facturacion_electronica = Entorno.Principal()
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-EC")
+            Try
+                For Each ticket As Form In {New Frm_Imprime_Ticketera, New Frm_Imprime_Ticketera_lista}
+                    ticket.Controls("lbl_factura").Text = "001-001-000000001"
+                    ticket.Show()
+                    ticket.Dispose()
+                Next
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = cultura
+            End Try
+        End Using
+        For i As Integer = 1 To 120
+            If Directory.GetFiles(Tickets).Length >= 2 Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Threading.Thread.Sleep(2000)
+        Dim textos As String() = Directory.GetFiles(Tickets).Select(Function(t) PdfTests.Texto(t)).ToArray()
+        Assert.Equal(2, textos.Length)
+        For Each texto As String In textos
+            Assert.Matches("CUADERNO UNIVERSITAR\s+5,25\s+21,00", texto)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Impresora_desconocida_muestra_su_mensaje_y_no_imprime()
         Using d As New Dialogos, f As frm_facturacion_electronica = Entorno.Principal()
             f.cmb_listado_impresoras.Text = "NoExiste"
