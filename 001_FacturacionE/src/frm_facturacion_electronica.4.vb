@@ -219,9 +219,9 @@ Partial Public Class frm_facturacion_electronica
         escribir_configuracion.Flush()
         escribir_configuracion.Close()
 
-        'Actualizar datos de empresa en la Base Datos
+        'Actualizar datos de empresa en la Base Datos (cada valor codificado para la direccion)
         Dim mensaje2 As String = ""
-        mensaje2 = "E_ruc_empresa=" & E_ruc_empresa & "&E_nombre_empresa=" & E_nombre_empresa & "&E_nombre_comercial=" & E_nombre_comercial & " (V" & Me.lbl_version_actual.Text & " " & Me.lbl_realease.Text & ")&E_direccion_empresa=" & E_direccion_empresa & "&E_ciudad_empresa=" & E_ciudad_empresa & "&E_telefono_empresa=" & E_telefono_empresa & "&E_email_empresa=" & E_email_empresa
+        mensaje2 = "E_ruc_empresa=" & Uri.EscapeDataString(E_ruc_empresa) & "&E_nombre_empresa=" & Uri.EscapeDataString(E_nombre_empresa) & "&E_nombre_comercial=" & Uri.EscapeDataString(E_nombre_comercial & " (V" & Me.lbl_version_actual.Text & " " & Me.lbl_realease.Text & ")") & "&E_direccion_empresa=" & Uri.EscapeDataString(E_direccion_empresa) & "&E_ciudad_empresa=" & Uri.EscapeDataString(E_ciudad_empresa) & "&E_telefono_empresa=" & Uri.EscapeDataString(E_telefono_empresa) & "&E_email_empresa=" & Uri.EscapeDataString(E_email_empresa)
 
         Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & mensaje2)
 
@@ -404,7 +404,7 @@ Partial Public Class frm_facturacion_electronica
 
     Private Sub btn_activar_web_general_Click(sender As Object, e As EventArgs) Handles btn_activar_web_general.Click
         txt_web_descarga.Text = "www.vendor.example/clientes"
-        Dim mensaje2 As String = "E_ruc_empresa=" & E_ruc_empresa & "&E_nombre_empresa=" & E_nombre_empresa & "&E_nombre_comercial=" & E_nombre_comercial & " (V" & Me.lbl_version_actual.Text & " " & Me.lbl_realease.Text & ")&E_direccion_empresa=" & E_direccion_empresa & "&E_ciudad_empresa=" & E_ciudad_empresa & "&E_telefono_empresa=" & E_telefono_empresa & "&E_email_empresa=" & E_email_empresa
+        Dim mensaje2 As String = "E_ruc_empresa=" & Uri.EscapeDataString(E_ruc_empresa) & "&E_nombre_empresa=" & Uri.EscapeDataString(E_nombre_empresa) & "&E_nombre_comercial=" & Uri.EscapeDataString(E_nombre_comercial & " (V" & Me.lbl_version_actual.Text & " " & Me.lbl_realease.Text & ")") & "&E_direccion_empresa=" & Uri.EscapeDataString(E_direccion_empresa) & "&E_ciudad_empresa=" & Uri.EscapeDataString(E_ciudad_empresa) & "&E_telefono_empresa=" & Uri.EscapeDataString(E_telefono_empresa) & "&E_email_empresa=" & Uri.EscapeDataString(E_email_empresa)
         Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & mensaje2)
     End Sub
 
