@@ -219,9 +219,9 @@ Partial Public Class frm_facturacion_electronica
         escribir_configuracion.Flush()
         escribir_configuracion.Close()
 
-        'Actualizar datos de empresa en la Base Datos (cada valor codificado para la direccion)
+        'Actualizar datos de empresa en la Base Datos
         Dim mensaje2 As String = ""
-        mensaje2 = "E_ruc_empresa=" & Uri.EscapeDataString(E_ruc_empresa) & "&E_nombre_empresa=" & Uri.EscapeDataString(E_nombre_empresa) & "&E_nombre_comercial=" & Uri.EscapeDataString(E_nombre_comercial & " (V" & Me.lbl_version_actual.Text & " " & Me.lbl_realease.Text & ")") & "&E_direccion_empresa=" & Uri.EscapeDataString(E_direccion_empresa) & "&E_ciudad_empresa=" & Uri.EscapeDataString(E_ciudad_empresa) & "&E_telefono_empresa=" & Uri.EscapeDataString(E_telefono_empresa) & "&E_email_empresa=" & Uri.EscapeDataString(E_email_empresa)
+        mensaje2 = datos_empresa_para_web()
 
         Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & mensaje2)
 
@@ -402,9 +402,14 @@ Partial Public Class frm_facturacion_electronica
         End Try
     End Sub
 
+    ''' <summary>The company's data as the query of reg.php on the vendor site, each value encoded for the address.</summary>
+    Private Function datos_empresa_para_web() As String
+        Return "E_ruc_empresa=" & Uri.EscapeDataString(E_ruc_empresa) & "&E_nombre_empresa=" & Uri.EscapeDataString(E_nombre_empresa) & "&E_nombre_comercial=" & Uri.EscapeDataString(E_nombre_comercial & " (V" & Me.lbl_version_actual.Text & " " & Me.lbl_realease.Text & ")") & "&E_direccion_empresa=" & Uri.EscapeDataString(E_direccion_empresa) & "&E_ciudad_empresa=" & Uri.EscapeDataString(E_ciudad_empresa) & "&E_telefono_empresa=" & Uri.EscapeDataString(E_telefono_empresa) & "&E_email_empresa=" & Uri.EscapeDataString(E_email_empresa)
+    End Function
+
     Private Sub btn_activar_web_general_Click(sender As Object, e As EventArgs) Handles btn_activar_web_general.Click
         txt_web_descarga.Text = "www.vendor.example/clientes"
-        Dim mensaje2 As String = "E_ruc_empresa=" & Uri.EscapeDataString(E_ruc_empresa) & "&E_nombre_empresa=" & Uri.EscapeDataString(E_nombre_empresa) & "&E_nombre_comercial=" & Uri.EscapeDataString(E_nombre_comercial & " (V" & Me.lbl_version_actual.Text & " " & Me.lbl_realease.Text & ")") & "&E_direccion_empresa=" & Uri.EscapeDataString(E_direccion_empresa) & "&E_ciudad_empresa=" & Uri.EscapeDataString(E_ciudad_empresa) & "&E_telefono_empresa=" & Uri.EscapeDataString(E_telefono_empresa) & "&E_email_empresa=" & Uri.EscapeDataString(E_email_empresa)
+        Dim mensaje2 As String = datos_empresa_para_web()
         Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & mensaje2)
     End Sub
 

@@ -19,6 +19,14 @@ Public Class EjecucionTests
         Loop
     End Sub
 
+    ''' <summary>One review of the sample company, as Timer_revisar runs it, without refreshing the list.</summary>
+    Private Shared Sub Revisar_una_vez()
+        Using f As frm_facturacion_electronica = Entorno.Principal()
+            f.chk_actualizar_cada_revision.Checked = False
+            Entorno.Invocar(f, "Timer_revisar_Tick", EventArgs.Empty)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Inicio_carga_la_empresa_de_la_linea_de_comando_y_arranca_la_revision()
         Using f As New frm_facturacion_electronica
@@ -75,10 +83,7 @@ Public Class EjecucionTests
         Entorno.Ejecutar("delete from documentos_electronicos where Clave_acceso not in ('" & nula & "','" & factura & "')")
         Entorno.Ejecutar("update documentos_electronicos set Ultima_accion=NULL, Xml_generado='SI', Xml_firmado='SI', Respuesta_SRI='AUTORIZADO' where Clave_acceso='" & nula & "'")
         Entorno.Ejecutar("update documentos_electronicos set Pdf_generado='SI' where Clave_acceso='" & factura & "'")
-        Using f As frm_facturacion_electronica = Entorno.Principal()
-            f.chk_actualizar_cada_revision.Checked = False
-            Entorno.Invocar(f, "Timer_revisar_Tick", EventArgs.Empty)
-        End Using
+        Revisar_una_vez()
         Assert.Equal("SI", Entorno.Estado("Xml_generado", factura))
     End Sub
 
@@ -87,10 +92,7 @@ Public Class EjecucionTests
         Const nota As String = "0112202604179001122300110010010000000011234567817"
         Entorno.Ejecutar("delete from documentos_electronicos where Clave_acceso<>'" & nota & "'")
         Entorno.Ejecutar("update documentos_electronicos set Pdf_generado='SI', Xml_generado='SI', Xml_firmado='SI', Ambiente='Otro' where Clave_acceso='" & nota & "'")
-        Using f As frm_facturacion_electronica = Entorno.Principal()
-            f.chk_actualizar_cada_revision.Checked = False
-            Entorno.Invocar(f, "Timer_revisar_Tick", EventArgs.Empty)
-        End Using
+        Revisar_una_vez()
         Assert.Contains("En la tabla Documentos electronicos el campo ambiente tiene que estar Pruebas o Produccion", Dialogos.Mensajes)
         Assert.Equal("", Entorno.Estado("Ultima_accion", nota))
     End Sub
