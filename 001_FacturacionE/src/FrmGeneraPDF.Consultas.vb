@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports Facturacion_E.Conversor_Numeros
 Imports iTextSharp.text
 Imports iTextSharp.text.pdf
 Partial Public Class FrmGeneraPDF

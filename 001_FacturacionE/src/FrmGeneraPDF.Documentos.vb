@@ -126,8 +126,7 @@ Partial Public Class FrmGeneraPDF
             cnn10.Open(Cadena_Conexion_SQL)
             nombre_pdf = G_Directorio_pdfs & "\" & numerofac & ".pdf"
 
-            Dim phrase As String = "It was the best of times..."
-            Dim helvetica As BaseFont = BaseFont.CreateFont(BaseFont.TIMES_BOLD, BaseFont.CP1250, BaseFont.NOT_EMBEDDED)
+            Dim times_bold As BaseFont = BaseFont.CreateFont(BaseFont.TIMES_BOLD, BaseFont.CP1250, BaseFont.NOT_EMBEDDED)
 
             ' FileMode.Create truncates any file of that name, and FileShare.None keeps other
             ' processes from opening it until the stream is disposed.
@@ -170,7 +169,7 @@ Partial Public Class FrmGeneraPDF
 
                         cb.RestoreState()
                         cb.BeginText()
-                        cb.SetFontAndSize(helvetica, 6) 'fuente extranjera
+                        cb.SetFontAndSize(times_bold, 6) 'fuente extranjera
                         Dim bf As BaseFont = iTextSharp.text.FontFactory.GetFont(FontFactory.HELVETICA, 12, iTextSharp.text.Font.NORMAL).BaseFont
                         cb.SetFontAndSize(bf, 12)
 
@@ -338,7 +337,7 @@ Partial Public Class FrmGeneraPDF
 
                                 cb.RestoreState()
                                 cb.BeginText()
-                                cb.SetFontAndSize(helvetica, 6) 'fuente extranjera
+                                cb.SetFontAndSize(times_bold, 6) 'fuente extranjera
                                 bf = iTextSharp.text.FontFactory.GetFont(FontFactory.HELVETICA, 12, iTextSharp.text.Font.NORMAL).BaseFont
                                 cb.SetFontAndSize(bf, 12)
 

@@ -18,7 +18,7 @@ Public Class FrmPdfCeldas
         Dim tabla As New PdfPTable(1)
         tabla.WidthPercentage = 50
         ' DefaultCell settings are copied only into cells the table builds from a string or
-        ' phrase. celda is added as a ready PdfPCell at 213, so this height does not apply to it.
+        ' phrase. celda is added as a ready PdfPCell, so this height does not apply to it.
         tabla.DefaultCell.FixedHeight = 10
         Dim texto As String = "Lorem ipsum dolor sit amet, consectetur adipiscing elit. Vestibulum a lorem at est lacinia dignissim. Donec sit amet tincidunt justo, vitae commodo turpis. Duis fringilla finibus ex, sed tincidunt ligula consequat sit amet. In sagittis lorem vitae orci efficitur placerat. Aliquam vel vestibulum metus. In vel lorem neque. Phasellus rutrum urna nec leo suscipit convallis. Pellentesque habitant morbi tristique senectus et netus et malesuada fames ac turpis egestas. Sed at est vulputate, pretium libero at, consectetur purus. Vivamus convallis fringilla urna in ullamcorper. Donec ut justo non turpis posuere condimentum. Quisque et pharetra nulla. Curabitur nec iaculis metus."
         Dim celda As New PdfPCell(New Phrase(texto))

@@ -8,18 +8,18 @@ Public Class Frm_Imprime_Ticketera
     Private Sub Frm_Imprime_Ticketera_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         If G_Impresora_ticketera.Trim <> "" Then
-            Dim nPrintersAvailable As String
-            nPrintersAvailable = "NO"
+            Dim Impresora_encontrada As String
+            Impresora_encontrada = "NO"
             ' The match is exact and case-sensitive against the trimmed setting, the name that gets
             ' assigned. An empty setting skips this check and leaves the default printer.
             For Each strPrinter As String In PrinterSettings.InstalledPrinters
                 If strPrinter = G_Impresora_ticketera.Trim Then
-                    nPrintersAvailable = "SI"
+                    Impresora_encontrada = "SI"
                 End If
             Next
             ' When the printer is missing, Load returns without printing and without closing the
             ' form.
-            If nPrintersAvailable = "NO" Then
+            If Impresora_encontrada = "NO" Then
                 MsgBox("No se encuentra la impresora " & G_Impresora_ticketera & " instalada en el sistema...", vbInformation)
                 Exit Sub
             Else
@@ -39,16 +39,16 @@ Public Class Frm_Imprime_Ticketera
                     ' Answering No or Cancel to any copy closes the form and skips all remaining
                     ' copies. Only Yes prints. With one copy no question is asked.
                     For i = 1 To Val(G_Copias_ticketera.Trim)
-                        Dim response2 = MsgBox("¿ Desea imprimir copia " & i & " de " & G_Copias_ticketera & " ?", vbYesNoCancel)
-                        If response2 = vbYes Then
+                        Dim respuesta = MsgBox("¿ Desea imprimir copia " & i & " de " & G_Copias_ticketera & " ?", vbYesNoCancel)
+                        If respuesta = vbYes Then
                             'despues de imprimir 
                             PD.Print()
                         End If
-                        If response2 = vbNo Then
+                        If respuesta = vbNo Then
                             Me.Close()
                             Exit Sub
                         End If
-                        If response2 = vbCancel Then
+                        If respuesta = vbCancel Then
                             Me.Close()
                             Exit Sub
                         End If

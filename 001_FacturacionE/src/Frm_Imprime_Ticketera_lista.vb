@@ -6,7 +6,7 @@ Public Class Frm_Imprime_Ticketera_lista
     Dim printFont As Font
     Dim printFont_peq As Font
     Dim printFont_gra As Font
-    Private Sub Frm_Imprime_Ticketera_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Frm_Imprime_Ticketera_lista_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' With no configured printer name, PD keeps its default printer.
         If G_Impresora_ticketera.Trim <> "" Then
             Dim Impresora_encontrada As String = "NO"
@@ -44,19 +44,18 @@ Public Class Frm_Imprime_Ticketera_lista
                 Dim respuesta As Integer
                 For i = 1 To Val(G_Copias_ticketera.Trim)
                     respuesta = MsgBox("¿ Desea imprimir copia " & i & " de " & G_Copias_ticketera & " ?", MsgBoxStyle.YesNoCancel)
-                    ' MsgBox returns 6 for Yes, 7 for No and 2 for Cancel. Yes prints this copy
-                    ' and moves on to the next one.
-                    If respuesta = 6 Then
+                    ' Yes prints this copy and moves on to the next one.
+                    If respuesta = MsgBoxResult.Yes Then
                         PD.Print()
                     End If
 
                     ' No and Cancel both close the form and skip all remaining copies.
-                    If respuesta = 7 Then
+                    If respuesta = MsgBoxResult.No Then
                         Me.Close()
                         Exit Sub
                     End If
 
-                    If respuesta = 2 Then
+                    If respuesta = MsgBoxResult.Cancel Then
                         Me.Close()
                         Exit Sub
                     End If

@@ -4,8 +4,6 @@ Module Funciones_generales
     ''' is returned unchanged, not truncated.
     ''' </summary>
     Function EncerarPuntoemision(NUMERO As String, digitos As Long) As String
-        Dim SALIDA_CON_CERO As String
-        SALIDA_CON_CERO = 1
         Dim cadena As String
         Dim j As Long
         cadena = ""
@@ -17,9 +15,8 @@ Module Funciones_generales
         Next
 
         cadena = cadena + NUMERO
-        SALIDA_CON_CERO = cadena
 
-        Return SALIDA_CON_CERO
+        Return cadena
     End Function
     ''' <summary>
     ''' Digits are weighted 2..7 cyclically from the right, and non-digits count as 0. For example,
@@ -28,18 +25,18 @@ Module Funciones_generales
     Function moduloonce(cadena As String) As String
         Dim reverso As String
         reverso = StrReverse(cadena)
-        Dim nuevoreverso As String
-        Dim mui As Long
-        Dim asignable As Long = 2
+        Dim digito As String
+        Dim posicion As Long
+        Dim factor As Long = 2
         Dim producto As Long
         Dim sumaProducto As Long
-        For mui = 1 To Len(reverso)
-            nuevoreverso = Mid(reverso, CInt(mui), 1)
-            producto = Val(nuevoreverso) * asignable
+        For posicion = 1 To Len(reverso)
+            digito = Mid(reverso, CInt(posicion), 1)
+            producto = Val(digito) * factor
             sumaProducto = sumaProducto + producto
-            asignable = asignable + 1
-            If asignable > 7 Then
-                asignable = 2
+            factor = factor + 1
+            If factor > 7 Then
+                factor = 2
             End If
         Next
 

@@ -226,10 +226,9 @@ Partial Public Class frm_facturacion_electronica
             Catch ex As Exception
                 MsgBox("Error en la carga de los datos de la empresa" & " Mensaje: " & ex.Message & vbCrLf & " Cadena:" & Cadena_Conexion_SQL_Raiz & vbCrLf)
                 Dim continuar As Integer
-                ' MsgBox returns 6 for Yes. End stops the program at once, and FormClosing does
-                ' not run.
+                ' End stops the program at once, and FormClosing does not run.
                 continuar = MsgBox("¿Desea terminar la ejecucion del programa para que la inicie manualmente cuando SQL server este activo o se haya solucionado el error de carga de datos de la empresa?...", MsgBoxStyle.YesNo Or MsgBoxStyle.Information)
-                If continuar = 6 Then
+                If continuar = MsgBoxResult.Yes Then
                     End
                 End If
                 ' On No, the form stays open with whatever shared values were set before the
@@ -282,12 +281,11 @@ Partial Public Class frm_facturacion_electronica
                     e.Cancel = False
                 Else
                     Dim continuar As Integer
-                    ' Style 4 is Yes/No, and the return value is 6 for Yes and 7 for No.
-                    continuar = MsgBox("¿Esta seguro de finalizar el sistema...? , Si este sistema no esta activo no podra enviar los documentos electrónicos al SRI...", 4)
-                    If continuar = 6 Then
+                    continuar = MsgBox("¿Esta seguro de finalizar el sistema...? , Si este sistema no esta activo no podra enviar los documentos electrónicos al SRI...", MsgBoxStyle.YesNo)
+                    If continuar = MsgBoxResult.Yes Then
                         reiniciar_documentos_electronicos()
                         e.Cancel = False
-                    ElseIf continuar = 7 Then
+                    ElseIf continuar = MsgBoxResult.No Then
                         ' No cancels the close and minimizes the form, so the program keeps
                         ' running.
                         e.Cancel = True

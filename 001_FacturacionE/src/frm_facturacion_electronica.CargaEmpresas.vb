@@ -20,14 +20,10 @@ Partial Public Class frm_facturacion_electronica
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
-        Dim fuente As String
-        Dim strTipoLetra As String
-        strTipoLetra = ""
         Dim fuentesCollection As New System.Drawing.Text.InstalledFontCollection
         Dim fuentes() As System.Drawing.FontFamily = fuentesCollection.Families
         For Each familia As System.Drawing.FontFamily In fuentes
-            fuente = familia.Name
-            cmb_fuente_ticketera.Items.Add(fuente)
+            cmb_fuente_ticketera.Items.Add(familia.Name)
         Next
         ' Index 1 selects the second installed font family. This setting throws if fewer than two
         ' families exist.
@@ -51,12 +47,9 @@ Partial Public Class frm_facturacion_electronica
             ' token, document type, number and company ID. With fewer tokens the indexing throws
             ' inside Load.
             Dim Arr_parametros() As String = linea_comando.Split(" ")
-            Dim LCTck As String = Arr_parametros(0)
-            Dim LC_Tipo_autorizacion As String = Arr_parametros(1)
             Dim LC_Tipo_Documento As String = Arr_parametros(2)
             Dim LC_Numero_Documento As String = Arr_parametros(3)
             Dim LC_Ambiente_empresa As String = Arr_parametros(4)
-            Dim LC_EmpresaTck As String = LC_Ambiente_empresa.Replace("_", " ")
             If LC_Tipo_Documento <> "FACTURA" Then
                 ' Only invoices go to the ticket printer. Any other type shows a message, and Load
                 ' ends here.
@@ -95,12 +88,9 @@ Partial Public Class frm_facturacion_electronica
             pic_bloquea_pantalla.Height = Height
 
             Dim Arr_parametros() As String = linea_comando.Split(" ")
-            Dim LCTck As String = Arr_parametros(0)
-            Dim LC_Tipo_autorizacion As String = Arr_parametros(1)
             Dim LC_Tipo_Documento As String = Arr_parametros(2)
             Dim LC_Numero_Documento As String = Arr_parametros(3)
             Dim LC_Ambiente_empresa As String = Arr_parametros(4)
-            Dim LC_EmpresaTck As String = LC_Ambiente_empresa.Replace("_", " ")
             If LC_Tipo_Documento <> "FACTURA" Then
                 MsgBox("No se puede enviar un tipo de documento diferente de FACTURA a la Ticketera...", vbInformation, "Error en la impresión de documento: " & LC_Tipo_Documento)
             Else
@@ -131,12 +121,10 @@ Partial Public Class frm_facturacion_electronica
             pic_bloquea_pantalla.Height = Height
 
             Dim Arr_parametros() As String = linea_comando.Split(" ")
-            Dim LCPdf As String = Arr_parametros(0)
             Dim LC_Clave_de_Acceso As String = Arr_parametros(1)
             Dim LC_Tipo_Documento As String = Arr_parametros(2)
             Dim LC_Numero_Documento As String = Arr_parametros(3)
             Dim LC_Ambiente_empresa As String = Arr_parametros(4)
-            Dim LC_Empresa As String = LC_Ambiente_empresa.Replace("_", " ")
 
             tabc_principal.SelectedIndex = 0
             tabc_principal.Visible = True
@@ -158,9 +146,7 @@ Partial Public Class frm_facturacion_electronica
                     ' Without the reader executable, ShellExecute opens the PDF with whatever
                     ' application Windows associates with the extension.
                     Dim Proceso = New Process()
-                    Dim LCMovimiento_archivado_firmado As String
-                    LCMovimiento_archivado_firmado = Variables_Globales.G_Directorio_pdfs & "\" & LC_Clave_de_Acceso & ".pdf"
-                    Proceso.StartInfo.FileName = LCMovimiento_archivado_firmado
+                    Proceso.StartInfo.FileName = Variables_Globales.G_Directorio_pdfs & "\" & LC_Clave_de_Acceso & ".pdf"
                     Proceso.StartInfo.UseShellExecute = True
                     Proceso.StartInfo.RedirectStandardOutput = False
                     Proceso.Start()
@@ -362,18 +348,18 @@ Preparar_listado_documentos:
             sCon.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             sCon.Open(Cadena_Conexion_SQL)
             rs = New ADODB.Recordset
-            Dim cadennn As String
+            Dim consulta As String
             ' The unseparated yyyyMMdd form is read by SQL Server the same way under any language
             ' setting.
-            cadennn = "SELECT * FROM documentos_electronicos WHERE Fecha_registro>='" & Format(dtdesde.Value, "yyyyMMdd HH:mm:ss") & "' and Fecha_registro<='" & Format(dthasta.Value, "yyyyMMdd HH:mm:ss") & "'"
+            consulta = "SELECT * FROM documentos_electronicos WHERE Fecha_registro>='" & Format(dtdesde.Value, "yyyyMMdd HH:mm:ss") & "' and Fecha_registro<='" & Format(dthasta.Value, "yyyyMMdd HH:mm:ss") & "'"
             ' Doubling single quotes keeps each filter value a literal inside the SQL text.
-            If cmb_ambiente.Text <> "Todos" Then cadennn = cadennn & " and ambiente='" & Replace(cmb_ambiente.Text, "'", "''") & "'"
-            If cmb_tipo_documento.Text <> "Todos" Then cadennn = cadennn & " and tipo_documento='" & Replace(cmb_tipo_documento.Text, "'", "''") & "'"
-            If cmb_filtro_autorizados.Text <> "Todos" Then cadennn = cadennn & " and xml_autorizado='" & Replace(cmb_filtro_autorizados.Text, "'", "''") & "'"
+            If cmb_ambiente.Text <> "Todos" Then consulta = consulta & " and ambiente='" & Replace(cmb_ambiente.Text, "'", "''") & "'"
+            If cmb_tipo_documento.Text <> "Todos" Then consulta = consulta & " and tipo_documento='" & Replace(cmb_tipo_documento.Text, "'", "''") & "'"
+            If cmb_filtro_autorizados.Text <> "Todos" Then consulta = consulta & " and xml_autorizado='" & Replace(cmb_filtro_autorizados.Text, "'", "''") & "'"
             ' Newest first matches the descending order shown in the grid.
-            cadennn = cadennn & " order by Fecha_registro desc"
+            consulta = consulta & " order by Fecha_registro desc"
             rs.Open(
-                    cadennn, sCon, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+                    consulta, sCon, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
             Dim Paso_Ingreso_Listado As Integer
 

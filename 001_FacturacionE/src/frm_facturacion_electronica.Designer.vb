@@ -217,7 +217,7 @@ Partial Class frm_facturacion_electronica
     Friend WithEvents btn_iniciar_con_windows As System.Windows.Forms.Button
     Friend WithEvents pic_bloquea_pantalla As System.Windows.Forms.PictureBox
     Friend WithEvents btn_ejemplo_conf_marcaria As System.Windows.Forms.Button
-    Friend WithEvents btn_ejemplo_conf_godaddy As System.Windows.Forms.Button
+    Friend WithEvents btn_ejemplo_conf_office365 As System.Windows.Forms.Button
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
     Friend WithEvents Label28 As System.Windows.Forms.Label
     Friend WithEvents Label27 As System.Windows.Forms.Label

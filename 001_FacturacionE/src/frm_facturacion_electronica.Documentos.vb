@@ -119,9 +119,7 @@ salir:
     End Sub
 
     Private Sub btn_visualizar_pdf_Click(sender As Object, e As EventArgs) Handles btn_visualizar_pdf.Click
-        Dim Archivo_Pdf As String
         Dim Respuesta As MsgBoxResult
-        Dim AproceedorPDF As Process
         ' The option is cleared and the user is told. It is not turned back on here.
         If chk_actualizar_cada_revision.Checked = True Then
             chk_actualizar_cada_revision.Checked = False
@@ -138,13 +136,12 @@ salir:
                 If File.Exists(G_Acrobat_reader_ubicacion) Then
                     Process.Start(New ProcessStartInfo(G_Acrobat_reader_ubicacion, argumento_linea_comando(G_Directorio_pdfs + "\" + Trim(Dgv_listado_documentos.CurrentRow.Cells(4).Value) + ".pdf")) With {.UseShellExecute = False, .WindowStyle = ProcessWindowStyle.Maximized})
                 Else
-                    AproceedorPDF = New Process()
-                    Archivo_Pdf = G_Directorio_pdfs + "\" + Trim(Dgv_listado_documentos.CurrentRow.Cells(4).Value) + ".pdf"
-                    AproceedorPDF.StartInfo.FileName = Archivo_Pdf
-                    AproceedorPDF.StartInfo.UseShellExecute = True
-                    AproceedorPDF.StartInfo.RedirectStandardOutput = False
-                    AproceedorPDF.Start()
-                    AproceedorPDF.Dispose()
+                    Dim Proceso As New Process()
+                    Proceso.StartInfo.FileName = G_Directorio_pdfs + "\" + Trim(Dgv_listado_documentos.CurrentRow.Cells(4).Value) + ".pdf"
+                    Proceso.StartInfo.UseShellExecute = True
+                    Proceso.StartInfo.RedirectStandardOutput = False
+                    Proceso.Start()
+                    Proceso.Dispose()
                 End If
             Else
                 Respuesta = MsgBox("No se encuentra archivo, ¿desea generarlo?...", vbYesNo)

@@ -151,7 +151,7 @@ Partial Public Class frm_facturacion_electronica
         Me.lbl_ejemplo_multi_email = New System.Windows.Forms.Label()
         Me.lbl_indicaciones_multi_email = New System.Windows.Forms.Label()
         Me.btn_ejemplo_conf_marcaria = New System.Windows.Forms.Button()
-        Me.btn_ejemplo_conf_godaddy = New System.Windows.Forms.Button()
+        Me.btn_ejemplo_conf_office365 = New System.Windows.Forms.Button()
         Me.chk_ssl_envio_email = New System.Windows.Forms.CheckBox()
         Me.Label21 = New System.Windows.Forms.Label()
         Me.txt_texto_email_personalizado = New System.Windows.Forms.TextBox()
@@ -1837,7 +1837,7 @@ Partial Public Class frm_facturacion_electronica
         Me.TabPage4.Controls.Add(Me.lbl_ejemplo_multi_email)
         Me.TabPage4.Controls.Add(Me.lbl_indicaciones_multi_email)
         Me.TabPage4.Controls.Add(Me.btn_ejemplo_conf_marcaria)
-        Me.TabPage4.Controls.Add(Me.btn_ejemplo_conf_godaddy)
+        Me.TabPage4.Controls.Add(Me.btn_ejemplo_conf_office365)
         Me.TabPage4.Controls.Add(Me.chk_ssl_envio_email)
         Me.TabPage4.Controls.Add(Me.Label21)
         Me.TabPage4.Controls.Add(Me.txt_texto_email_personalizado)
@@ -1925,15 +1925,15 @@ Partial Public Class frm_facturacion_electronica
         Me.btn_ejemplo_conf_marcaria.Text = "Marcaria"
         Me.btn_ejemplo_conf_marcaria.UseVisualStyleBackColor = False
         '
-        'btn_ejemplo_conf_godaddy
+        'btn_ejemplo_conf_office365
         '
-        Me.btn_ejemplo_conf_godaddy.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.btn_ejemplo_conf_godaddy.Location = New System.Drawing.Point(284, 163)
-        Me.btn_ejemplo_conf_godaddy.Name = "btn_ejemplo_conf_godaddy"
-        Me.btn_ejemplo_conf_godaddy.Size = New System.Drawing.Size(224, 23)
-        Me.btn_ejemplo_conf_godaddy.TabIndex = 223
-        Me.btn_ejemplo_conf_godaddy.Text = "Email Microsoft 365 Cydatec"
-        Me.btn_ejemplo_conf_godaddy.UseVisualStyleBackColor = False
+        Me.btn_ejemplo_conf_office365.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.btn_ejemplo_conf_office365.Location = New System.Drawing.Point(284, 163)
+        Me.btn_ejemplo_conf_office365.Name = "btn_ejemplo_conf_office365"
+        Me.btn_ejemplo_conf_office365.Size = New System.Drawing.Size(224, 23)
+        Me.btn_ejemplo_conf_office365.TabIndex = 223
+        Me.btn_ejemplo_conf_office365.Text = "Email Microsoft 365 Cydatec"
+        Me.btn_ejemplo_conf_office365.UseVisualStyleBackColor = False
         '
         'chk_ssl_envio_email
         '

@@ -220,10 +220,7 @@ Partial Public Class frm_facturacion_electronica
         escribir_configuracion.Close()
 
         'Actualizar datos de empresa en la Base Datos
-        Dim mensaje2 As String = ""
-        mensaje2 = datos_empresa_para_web()
-
-        Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & mensaje2)
+        Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & datos_empresa_para_web())
 
     End Sub
 
@@ -409,8 +406,7 @@ Partial Public Class frm_facturacion_electronica
 
     Private Sub btn_activar_web_general_Click(sender As Object, e As EventArgs) Handles btn_activar_web_general.Click
         txt_web_descarga.Text = "www.vendor.example/clientes"
-        Dim mensaje2 As String = datos_empresa_para_web()
-        Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & mensaje2)
+        Me.web_guarda_empresa.Navigate("http://www.vendor.example/clientes/reg.php?" & datos_empresa_para_web())
     End Sub
 
     Private Sub btn_presentar_Click(sender As Object, e As EventArgs) Handles btn_presentar.Click
@@ -473,7 +469,7 @@ Partial Public Class frm_facturacion_electronica
         End Try
     End Sub
 
-    Private Sub btn_ejemplo_conf_godaddy_Click(sender As Object, e As EventArgs) Handles btn_ejemplo_conf_godaddy.Click
+    Private Sub btn_ejemplo_conf_office365_Click(sender As Object, e As EventArgs) Handles btn_ejemplo_conf_office365.Click
         txt_host_email.Text = "smtp.office365.com"
         txt_puerto_email.Text = "587"
         chk_ssl_envio_email.Checked = True

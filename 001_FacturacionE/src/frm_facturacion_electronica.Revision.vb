@@ -566,13 +566,14 @@ Partial Public Class frm_facturacion_electronica
                         ' Without ";" there is a single recipient. With ";" one email_ftp.exe
                         ' process is launched per address.
                         If posicion_puntoycoma = 0 Then
-                            Dim variable1 As Integer
-                            variable1 = 2
-                            If variable1 = 1 Then
+                            ' 1 sends from a fixed account, 2 from the company's own account.
+                            Dim cuenta_de_envio As Integer
+                            cuenta_de_envio = 2
+                            If cuenta_de_envio = 1 Then
                                 Call Shell("C:\ZalvoTix-E\email_ftp.exe comprobantes@correo.example " & argumento_linea_comando(email_cliente.Trim) & " 587 smtp.office365.com CLAVE_EMAIL " & G_Directorio_pdfs & " " & G_Directorio_autorizadas & " " & Clave & " " & E_nombre_comercial.Replace(" ", "_") & " " & cmb_nombre_odbc_empresa.Text & txt_directorio.Text & " " & G_Clave_odbc, AppWinStyle.NormalFocus, False)
                             End If
 
-                            If variable1 = 2 Then
+                            If cuenta_de_envio = 2 Then
                                 ' Spaces in E_nombre_comercial become underscores so the name
                                 ' stays one argument. cmb_nombre_odbc_empresa.Text and
                                 ' txt_directorio.Text are joined with no separator into a single
@@ -642,10 +643,9 @@ Partial Public Class frm_facturacion_electronica
                 ' normally.
                 If UCase(Tipo) = "FACTURA" Then
                     Dim rspC As New ADODB.Recordset
-                    Dim SICCCOMPROMGSQL_Clientes As String = "Select CLI.ruc FROM EGRESOCAB AS CAB INNER JOIN CLIENTES AS CLI ON CAB.CLIENTE = CLI.RUC WHERE CAB.REFEGRESO = ?"
                     Dim cmdC As New ADODB.Command
                     cmdC.ActiveConnection = oconexion_remota
-                    cmdC.CommandText = SICCCOMPROMGSQL_Clientes
+                    cmdC.CommandText = "Select CLI.ruc FROM EGRESOCAB AS CAB INNER JOIN CLIENTES AS CLI ON CAB.CLIENTE = CLI.RUC WHERE CAB.REFEGRESO = ?"
                     ' The document number is bound as a parameter rather than joined into the SQL
                     ' text.
                     cmdC.Parameters.Append(cmdC.CreateParameter("refegreso", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, No_documento))

@@ -177,7 +177,6 @@ Partial Public Class frm_facturacion_electronica
     ''' text returns True.
     ''' </summary>
     Function verifica_caracteres_de_control(cadena As String) As Boolean
-        Dim buscar As String = "any" + Chr(31) + "usuario@correo.example"
         Dim encontro_caracter_de_control As Boolean = False
         Dim t As Integer
         ' Mid positions start at 1. Len of an empty string or Nothing is 0, so the loop does not

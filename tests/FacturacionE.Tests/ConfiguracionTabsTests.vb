@@ -156,7 +156,7 @@ Public Class ConfiguracionTabsTests
     Public Sub Ejemplos_de_correo_llenan_servidor_puerto_y_ssl()
         Entorno.Clic(F, "btn_ejemplo_conf_marcaria")
         Assert.Equal({"mail.marcaria.com", "587"}, {F.txt_host_email.Text, F.txt_puerto_email.Text})
-        Entorno.Clic(F, "btn_ejemplo_conf_godaddy")
+        Entorno.Clic(F, "btn_ejemplo_conf_office365")
         Assert.Equal({"smtp.office365.com", "587"}, {F.txt_host_email.Text, F.txt_puerto_email.Text})
         Assert.True(F.chk_ssl_envio_email.Checked)
     End Sub
