@@ -7,7 +7,7 @@ Module Funciones_generales
         Dim cadena As String
         Dim j As Long
         cadena = ""
-        Dim i As Object
+        Dim i As Long
         j = Len(NUMERO)
 
         For i = 1 To digitos - j
@@ -40,7 +40,7 @@ Module Funciones_generales
             End If
         Next
 
-        Dim mod11 As Object
+        Dim mod11 As Long
         Dim n2 As Long
 
         mod11 = (sumaProducto) Mod 11

@@ -2,7 +2,6 @@
 Partial Class frm_facturacion_electronica
     Inherits System.Windows.Forms.Form
 
-    Private pos As System.Drawing.Point
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 

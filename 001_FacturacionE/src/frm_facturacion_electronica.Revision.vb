@@ -39,7 +39,7 @@ Partial Public Class frm_facturacion_electronica
         Dim Xml_firmado As String = ""
         Dim Xml_autorizado As String = ""
         Dim documentos_enviados_email As String = ""
-        Dim documentos_envidos_ftp As String = ""
+        Dim documentos_subidos_ftp As String = ""
         Dim Ultima_accion As String = ""
         Dim Respuesta_SRI As String = ""
         Dim Fecha_autorizacion As String = ""
@@ -75,7 +75,7 @@ Partial Public Class frm_facturacion_electronica
                 Xml_firmado = Trim(rsp.Fields("Xml_firmado").Value)
                 Xml_autorizado = Trim(rsp.Fields("Xml_autorizado").Value)
                 documentos_enviados_email = Trim(rsp.Fields("Documentos_enviados_email").Value)
-                documentos_envidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
+                documentos_subidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
                 Ultima_accion = Trim(rsp.Fields("Ultima_accion").Value)
                 Respuesta_SRI = Trim(rsp.Fields("Respuesta_SRI").Value)
                 If IsDBNull(rsp.Fields("Fecha_autorizacion").Value) Then
@@ -209,7 +209,7 @@ Partial Public Class frm_facturacion_electronica
                 Xml_firmado = Trim(rsp.Fields("Xml_firmado").Value)
                 Xml_autorizado = Trim(rsp.Fields("Xml_autorizado").Value)
                 documentos_enviados_email = Trim(rsp.Fields("Documentos_enviados_email").Value)
-                documentos_envidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
+                documentos_subidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
                 Ultima_accion = Trim(rsp.Fields("Ultima_accion").Value)
                 Respuesta_SRI = Trim(rsp.Fields("Respuesta_SRI").Value)
                 If IsDBNull(rsp.Fields("Fecha_autorizacion").Value) Then
@@ -316,7 +316,7 @@ Partial Public Class frm_facturacion_electronica
                 Xml_firmado = Trim(rsp.Fields("Xml_firmado").Value)
                 Xml_autorizado = Trim(rsp.Fields("Xml_autorizado").Value)
                 documentos_enviados_email = Trim(rsp.Fields("Documentos_enviados_email").Value)
-                documentos_envidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
+                documentos_subidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
                 Ultima_accion = Trim(rsp.Fields("Ultima_accion").Value)
                 Respuesta_SRI = Trim(rsp.Fields("Respuesta_SRI").Value)
                 If IsDBNull(rsp.Fields("Fecha_autorizacion").Value) Then
@@ -366,7 +366,7 @@ Partial Public Class frm_facturacion_electronica
                 Xml_firmado = Trim(rsp.Fields("Xml_firmado").Value)
                 Xml_autorizado = Trim(rsp.Fields("Xml_autorizado").Value)
                 documentos_enviados_email = Trim(rsp.Fields("Documentos_enviados_email").Value)
-                documentos_envidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
+                documentos_subidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
                 Ultima_accion = Trim(rsp.Fields("Ultima_accion").Value)
                 Respuesta_SRI = Trim(rsp.Fields("Respuesta_SRI").Value)
                 If IsDBNull(rsp.Fields("Fecha_autorizacion").Value) Then
@@ -416,7 +416,7 @@ Partial Public Class frm_facturacion_electronica
                 Xml_firmado = Trim(rsp.Fields("Xml_firmado").Value)
                 Xml_autorizado = Trim(rsp.Fields("Xml_autorizado").Value)
                 documentos_enviados_email = Trim(rsp.Fields("Documentos_enviados_email").Value)
-                documentos_envidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
+                documentos_subidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
                 Ultima_accion = Trim(rsp.Fields("Ultima_accion").Value)
                 Respuesta_SRI = Trim(rsp.Fields("Respuesta_SRI").Value)
                 If IsDBNull(rsp.Fields("Fecha_autorizacion").Value) Then
@@ -466,7 +466,7 @@ Partial Public Class frm_facturacion_electronica
                 Xml_firmado = Trim(rsp.Fields("Xml_firmado").Value)
                 Xml_autorizado = Trim(rsp.Fields("Xml_autorizado").Value)
                 documentos_enviados_email = Trim(rsp.Fields("Documentos_enviados_email").Value)
-                documentos_envidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
+                documentos_subidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
                 Ultima_accion = Trim(rsp.Fields("Ultima_accion").Value)
                 Respuesta_SRI = Trim(rsp.Fields("Respuesta_SRI").Value)
                 If IsDBNull(rsp.Fields("Fecha_autorizacion").Value) Then
@@ -536,7 +536,7 @@ Partial Public Class frm_facturacion_electronica
                 Xml_firmado = Trim(rsp.Fields("Xml_firmado").Value)
                 Xml_autorizado = Trim(rsp.Fields("Xml_autorizado").Value)
                 documentos_enviados_email = Trim(rsp.Fields("Documentos_enviados_email").Value)
-                documentos_envidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
+                documentos_subidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
                 Ultima_accion = Trim(rsp.Fields("Ultima_accion").Value)
                 Respuesta_SRI = Trim(rsp.Fields("Respuesta_SRI").Value)
                 If IsDBNull(rsp.Fields("Fecha_autorizacion").Value) Then
@@ -582,7 +582,7 @@ Partial Public Class frm_facturacion_electronica
                             End If
                         Else
                             Dim clientes() As String
-                            Dim j As Object
+                            Dim j As Integer
                             ' A trailing ";" gives an empty entry, which is still launched with
                             ' the argument "".
                             clientes = Split(email_cliente.Trim, ";")
@@ -621,7 +621,7 @@ Partial Public Class frm_facturacion_electronica
                 Xml_firmado = Trim(rsp.Fields("Xml_firmado").Value)
                 Xml_autorizado = Trim(rsp.Fields("Xml_autorizado").Value)
                 documentos_enviados_email = Trim(rsp.Fields("Documentos_enviados_email").Value)
-                documentos_envidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
+                documentos_subidos_ftp = Trim(rsp.Fields("Documentos_subidos_ftp").Value)
                 Ultima_accion = Trim(rsp.Fields("Ultima_accion").Value)
                 Respuesta_SRI = Trim(rsp.Fields("Respuesta_SRI").Value)
                 If IsDBNull(rsp.Fields("Fecha_autorizacion").Value) Then
