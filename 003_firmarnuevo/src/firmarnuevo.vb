@@ -1,6 +1,6 @@
 Public Class firmarnuevo
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_firmar.Click
+    Private Sub cmd_firmar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_firmar.Click
 
         InitializeComponent()
 
