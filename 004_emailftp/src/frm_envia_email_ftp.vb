@@ -2,22 +2,15 @@ Imports ADODB
 Public Class frm_envia_email_ftp
     Private Sub frm_envia_email_ftp_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Visible = False
-        Dim Linea_entrada As String = ""
-
-        Linea_entrada = Trim(Interaction.Command())
+        Dim Linea_entrada As String = Trim(Interaction.Command())
         lbl_parametros.Text = Linea_entrada
 
 
         Dim delimitador As Char = " "
 
 
-        Dim iaf As String() = Linea_entrada.Split(delimitador)
-        Dim conteo As Integer = 0
-
-
-        For Each sValue As String In iaf
-            conteo = conteo + 1
-        Next
+        Dim argumentos As String() = Linea_entrada.Split(delimitador)
+        Dim conteo As Integer = argumentos.Length
 
         If conteo = 11 Or conteo = 9 Then
 
@@ -57,17 +50,17 @@ Public Class frm_envia_email_ftp
             Dim odbc As String 'ODBC 
             Dim clave_odbc As String
 
-            email_ori = iaf(0)
-            email_des = iaf(1)
-            puerto = iaf(2)
-            host = iaf(3)
-            clave_em = iaf(4)
-            dir_pdf = iaf(5)
-            dir_xml = iaf(6)
-            clave_acc = iaf(7)
-            empresa = iaf(8)
-            odbc = iaf(9)
-            clave_odbc = iaf(10)
+            email_ori = argumentos(0)
+            email_des = argumentos(1)
+            puerto = argumentos(2)
+            host = argumentos(3)
+            clave_em = argumentos(4)
+            dir_pdf = argumentos(5)
+            dir_xml = argumentos(6)
+            clave_acc = argumentos(7)
+            empresa = argumentos(8)
+            odbc = argumentos(9)
+            clave_odbc = argumentos(10)
             If Trim(clave_odbc) = "." Then
                 clave_odbc = ""
             End If
@@ -92,8 +85,7 @@ Public Class frm_envia_email_ftp
                 archivo_pdf.Name = clave_acc.Trim() & ".pdf" : archivo_pdf.ContentDisposition.FileName = archivo_pdf.Name
                 archivo_xml.Name = clave_acc.Trim() & ".xml" : archivo_xml.ContentDisposition.FileName = archivo_xml.Name
 
-                Dim mainmsg As String = ""
-                mainmsg = GetSetting("Facturacion-E", UCase(Trim(empresa)), "Texto_para_email", "Saludos adjuntamos a este mail su comprobante en formato PDF y XML, adicionalmente le recordamos que la impresión del archivo PDF no posee validez tributaria y no es necesario que lo imprima.")
+                Dim mainmsg As String = GetSetting("Facturacion-E", UCase(Trim(empresa)), "Texto_para_email", "Saludos adjuntamos a este mail su comprobante en formato PDF y XML, adicionalmente le recordamos que la impresión del archivo PDF no posee validez tributaria y no es necesario que lo imprima.")
 
                 Dim secmsg As String = "<p></p>" & _
                                         "<p>Documento electrónico emitido y enviado mediante el sistema " & _
@@ -153,15 +145,15 @@ Public Class frm_envia_email_ftp
             Dim Clave_ODBC As String
 
 
-            FTP = iaf(0)
-            USUARIO = iaf(1)
-            CLAVE = iaf(2)
-            DIRPDF = iaf(3)
-            DIRXML = iaf(4)
-            CLAVEACCESO = iaf(5)
-            METODO = iaf(6)
-            ODBC = iaf(7)
-            Clave_ODBC = iaf(8)
+            FTP = argumentos(0)
+            USUARIO = argumentos(1)
+            CLAVE = argumentos(2)
+            DIRPDF = argumentos(3)
+            DIRXML = argumentos(4)
+            CLAVEACCESO = argumentos(5)
+            METODO = argumentos(6)
+            ODBC = argumentos(7)
+            Clave_ODBC = argumentos(8)
 
             If Trim(Clave_ODBC) = "." Then
                 Clave_ODBC = ""
